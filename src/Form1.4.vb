@@ -1,0 +1,264 @@
+Imports System.IO
+Imports System.Security.AccessControl
+Imports System.Security.Principal
+Imports DevExpress.LookAndFeel
+Imports DevExpress.Utils
+Imports DevExpress.Utils.Animation
+Imports DevExpress.XtraEditors
+Imports DevExpress.XtraEditors.Controls
+Imports DevExpress.XtraEditors.ViewInfo
+Imports DevExpress.XtraGrid
+Imports DevExpress.XtraGrid.Columns
+Imports DevExpress.XtraGrid.Views.Base
+Imports DevExpress.XtraGrid.Views.Grid
+Imports DevExpress.XtraSplashScreen
+Imports DevExpress.XtraTab
+Imports ExtensionMethods
+Imports FastColoredTextBoxNS
+Imports RoboSharp
+Imports RoboSharp.Interfaces
+Imports Serilog
+Imports Serilog.Core
+Imports DevExpress.XtraEditors.Repository
+Imports System.Text
+Imports System.Security.Cryptography
+Imports DesktopBridge
+Imports System.Runtime.InteropServices
+Imports System.Runtime.CompilerServices
+Imports Exceptionless
+Imports Exceptionless.Models.Data
+Imports Microsoft.VisualBasic.FileIO
+
+Partial Public Class Form1
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Public Class FileError
+        Public Property [Error] As String
+    End Class
+
+    Private Async Sub btnStart_Click(sender As Object, e As EventArgs) Handles btnStart.Click
+
+        If cbDestination.SelectedItem Is Nothing Then
+            XtraMessageBox.Show($"You need to select a destination drive", "Backup Assist", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Exit Sub
+        End If
+
+        If SelectedBackupType = BackupType.Incremental Or SelectedBackupType = BackupType.Mirror Then
+            ' Incremental and Mirror always use the same folder per computer and user, so each run
+            ' updates the earlier copy. The item text must start with a drive root such as "E:\",
+            ' or Substring(0, 3) throws.
+            destinationpath = Path.Combine(cbDestination.SelectedItem.ToString.Substring(0, 3), "Backup", ComputerName, paths.LoggedOnUser)
+        End If
+
+        If SelectedBackupType = BackupType.Full Then
+            ' The folder name has minute resolution, so two Full runs started in the same minute
+            ' write to the same folder.
+            destinationpath = Path.Combine(cbDestination.SelectedItem.ToString.Substring(0, 3), "Backup", DateTime.Now.ToString("dd-MM-yyyy_HHmm"), ComputerName, paths.LoggedOnUser)
+        End If
+
+        If Not Directory.Exists(Path.GetPathRoot(destinationpath)) Then
+            XtraMessageBox.Show($"Destination Path: {vbNewLine}{vbNewLine}{Path.GetPathRoot(destinationpath)}{vbNewLine}(Root of {destinationpath}){vbNewLine}{vbNewLine}Does not exist or is not accessible", "Program Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
+
+        'test if destination drive is writable
+        Try
+            ' The probe goes at the drive root because the backup folder may not exist yet. A
+            ' random name avoids clashing with an existing file, and DeleteOnClose removes it when
+            ' the Using block ends.
+            Using File.Create(Path.Combine(Path.GetPathRoot(destinationpath), Path.GetRandomFileName()), 1, FileOptions.DeleteOnClose)
+            End Using
+        Catch exception As Exception
+            ' These branches match the exception message as English text; any other wording
+            ' reaches the generic branch below.
+            If exception.Message.Contains("The media is write protected.") Then
+                XtraMessageBox.Show($"The drive you are trying to use ({Path.GetPathRoot(destinationpath)}) is write protected, meaning it cannot be written to.{vbNewLine}{vbNewLine}Tip: Some USB memory sticks have a switch on the side to turn on/off write protection, if so ensure it is set correctly.{vbNewLine}{vbNewLine}If not try using a different external drive.", "Program Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            ElseIf exception.Message.Contains("Access to the path") And exception.Message.Contains("is denied.") Then
+                XtraMessageBox.Show($"Access to the path '{Path.GetPathRoot(destinationpath)}' is denied, which usually indicates you don't have permission to access the location, or it is read-only.{vbNewLine}{vbNewLine}Try using a different external drive.", "Program Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Else
+                XtraMessageBox.Show($"There is an issue with your chosen destination - see error message below:{vbNewLine}{vbNewLine}{exception.Message}", "Program Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                ' Only errors not recognised above are sent to Exceptionless; write protection and
+                ' access denied are only shown to the user.
+                exception.ToExceptionless.AddTags("btnStart_Click-Checkdestinationroot").AddObject(SelectedBackupType, "SelectedBackupType").AddObject(cbDestination.SelectedItem.ToString.Substring(0, 3), "cbDestination").AddObject(ComputerName, "ComputerName").AddObject(paths.LoggedOnUser, "paths.LoggedOnUser").AddObject(DateTime.Now.ToString("dd-MM-yyyy_HHmm"), "DateTime.Now").AddObject(destinationpath, "destinationpath").Submit()
+            End If
+            ' Every failed probe stops here, before any job is queued.
+            Exit Sub
+        End Try
+
+        'Add jobs to queue
+
+        If cbDocuments.Checked Then
+            AddJob("Documents", paths.DocumentsPath, destinationpath)
+        End If
+
+        If cbPictures.Checked Then
+            AddJob("Pictures", paths.PicturesPath, destinationpath)
+        End If
+
+        If cbMusic.Checked Then
+            AddJob("Music", paths.MusicPath, destinationpath)
+        End If
+
+        If cbVideos.Checked Then
+            AddJob("Videos", paths.VideosPath, destinationpath)
+        End If
+
+        If cbDesktop.Checked Then
+            AddJob("Desktop", paths.DesktopPath, destinationpath)
+        End If
+
+        If cbDownloads.Checked Then
+            AddJob("Downloads", paths.DownloadsPath, destinationpath)
+        End If
+
+        If cbEdgeFavorites.Checked Then
+            ' Only the Bookmarks file in the Default profile is copied, not the whole profile
+            ' folder.
+            AddJobWithFile("Microsoft Edge Favorites", Path.Combine(paths.AppData, "Microsoft\Edge\User Data\Default\"), "Bookmarks", destinationpath)
+        End If
+
+        If cbChromeBookmarks.Checked Then
+            AddJobWithFile("Google Chrome Bookmarks", Path.Combine(paths.AppData, "Google\Chrome\User Data\Default\"), "Bookmarks", destinationpath)
+        End If
+
+        If cbIEFavorites.Checked Then
+            AddJob("Internet Explorer Favorites", paths.IEFavoritesPath, destinationpath)
+        End If
+
+        If cbOutlook.Checked Then
+            ' Both Outlook locations can be queued in the same run.
+            If OutlookFilesInDocuments Then
+                AddJob("Outlook (Documents)", Path.Combine(paths.DocumentsPath, "Outlook Files"), destinationpath)
+            End If
+            If OutlookPSTFilesInAppdata Then
+                'C:\Users\...\AppData\Local\Microsoft\Outlook
+                AddJob("Outlook (AppData)", Path.Combine(paths.AppData, "Microsoft\Outlook"), destinationpath)
+            End If
+        End If
+
+        If cbEmClient.Checked Then
+            AddJob("eM Client", paths.emClientPath, destinationpath)
+        End If
+
+        If cbWindowsLiveMail.Checked Then
+            AddJob("Windows Live Mail", paths.WindowsLiveMailPath, destinationpath)
+        End If
+
+        If cbSageAccounts.Checked Then
+            AddJob("Sage Accounts", paths.SageAccountsPath, destinationpath)
+        End If
+
+        If ListBoxControl_CustomSources.ItemCount > 0 Then
+            Dim tempcounter As Integer = 1
+            For Each item As Object In ListBoxControl_CustomSources.Items
+                ' Custom sources are numbered from 1 in list order, so each job gets a distinct
+                ' name.
+                AddJobCustom($"Custom Source ({tempcounter})", item.ToString, destinationpath)
+                tempcounter += 1
+            Next
+        End If
+
+        ' With System checked the run goes ahead even if the queue is empty.
+        If Not cbSystem.Checked And queue.ListCount = 0 Then
+            XtraMessageBox.Show($"You need to select items to backup", "Backup Assist", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Exit Sub
+        End If
+
+        If Not ToggleSwitchMode.IsOn Then
+            'check if programs are open that might be locking files
+            If Process.GetProcessesByName("iexplore").Length >= 1 Or
+             Process.GetProcessesByName("winword").Length >= 1 Or
+             Process.GetProcessesByName("excel").Length >= 1 Or
+             Process.GetProcessesByName("wlmail").Length >= 1 Or
+             Process.GetProcessesByName("chrome").Length >= 1 Or
+             Process.GetProcessesByName("mailclient").Length >= 1 Or
+             Process.GetProcessesByName("outlook").Length >= 1 Then
+                ' This message only has an OK button, so it cannot cancel the backup; it just
+                ' pauses until the user confirms.
+                XtraMessageBox.Show($"It is recommended you close all other programs before starting the backup{vbNewLine}{vbNewLine}e.g. Google Chrome, Microsoft Edge, Microsoft Word, Microsoft Excel, Microsoft Outlook, eM Client, Sage etc{vbNewLine}{vbNewLine}Click OK when ready to proceed", "Backup Assist", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            End If
+        End If
+
+
+        ' The selection page is disabled so choices cannot change while analysis and backup run.
+        XtraTabPage_Selection.PageEnabled = False
+        XtraTabPage_AnalyzeBackup.PageEnabled = True
+        StepProgressBarItem_Analyze.State = StepProgressBarItemState.Active
+        XtraTabPage_AnalyzeBackup.ImageOptions.Image = My.Resources.file_scanner
+        XtraTabControl1.SelectedTabPage = XtraTabPage_AnalyzeBackup
+
+        ' NotEnoughSpace and NothingToBackup are read only after this await, so they must be set
+        ' by the time Analyze completes.
+        Await Analyze()
+
+        ' This path leaves before the shutdown check, so a space shortfall never turns the
+        ' computer off.
+        If NotEnoughSpace Then
+            'cancel backup as not enough space on external drive
+            XtraTabPage_AnalyzeBackup.PageEnabled = False
+            XtraTabPage_Finished.PageEnabled = True
+            StepProgressBarItem_Finished.State = StepProgressBarItemState.Active
+            XtraTabControl1.SelectedTabPage = XtraTabPage_Finished
+            XtraTabPage_Finished.ImageOptions.Image = My.Resources.cross
+            StepProgressBarItem_Finished.ContentBlock1.ActiveStateImageOptions.Image = My.Resources.cross
+            Update_TextField(lblFinished, "Backup Cancelled - Not Enough Disk Space")
+            btnOpenBackupFolder.Visible = False
+            FastColoredTextBox1.Visible = False
+            Exit Sub
+        End If
+
+        ' When there is nothing to back up, Start is skipped but the finished page is still shown.
+        If NothingToBackup = False Then
+            StepProgressBarItem_Backup.State = StepProgressBarItemState.Active
+            XtraTabPage_AnalyzeBackup.ImageOptions.Image = My.Resources.backup
+            XtraTabPage_AnalyzeBackup.Text = "Backup"
+            Await Start()
+        End If
+
+        'backup is done at this point
+        XtraTabPage_AnalyzeBackup.PageEnabled = False
+        XtraTabPage_Finished.PageEnabled = True
+        StepProgressBarItem_Finished.State = StepProgressBarItemState.Active
+        XtraTabControl1.SelectedTabPage = XtraTabPage_Finished
+
+        ' A cancelled run also skips the shutdown below.
+        If BackupStopped Then
+            'user clicked cancel button
+            Update_TextField(lblFinished, "Backup Cancelled")
+            XtraTabPage_Finished.ImageOptions.Image = My.Resources.cross
+            StepProgressBarItem_Finished.ContentBlock1.ActiveStateImageOptions.Image = My.Resources.cross
+            btnOpenBackupFolder.Visible = False
+            FastColoredTextBox1.Visible = False
+        Else
+            If NothingToBackup = False Then
+                If ErrorsOccurred = False Then
+                    Update_TextField(lblFinished, "Backup Completed")
+                Else
+                    Update_TextField(lblFinished, "Backup Completed With Errors")
+                End If
+
+                'Show log
+                Try
+                    ' Any failure to load the log is ignored so the finished page still appears.
+                    ' The Show Log button is only offered when the text box is hidden.
+                    FastColoredTextBox1.OpenBindingFile(Path.Combine(LogPath, LogFile), System.Text.Encoding.UTF8)
+                    If FastColoredTextBox1.Visible = False Then btnShowLog.Visible = True
+                Catch ex As Exception
+
+                End Try
+            Else
+                Update_TextField(lblFinished, "Backup Completed - Nothing To Backup")
+                btnOpenBackupFolder.Visible = False
+                FastColoredTextBox1.Visible = False
+            End If
+
+            If cbShutdown.Checked Then
+                ' Windows shuts down after 120 seconds. This runs after a completed backup,
+                ' including one with errors or nothing to back up.
+                Process.Start("shutdown", "-s -t 120")
+            End If
+        End If
+
+    End Sub
+
+End Class
