@@ -276,9 +276,9 @@ Partial Public Class Form1 : Inherits XtraForm
         'Data Source
         progressData = New BindingList(Of ProgressData)
 
-        progressData.Add(New ProgressData() With {.Type = ProgressData.DataType.Files})
-        progressData.Add(New ProgressData() With {.Type = ProgressData.DataType.Directories})
-        progressData.Add(New ProgressData() With {.Type = ProgressData.DataType.Size})
+        progressData.Add(New ProgressData() With {.Type = Global.Backup_Assist.ProgressData.DataType.Files})
+        progressData.Add(New ProgressData() With {.Type = Global.Backup_Assist.ProgressData.DataType.Directories})
+        progressData.Add(New ProgressData() With {.Type = Global.Backup_Assist.ProgressData.DataType.Size})
 
         'Set the DataSource
         GridControl_Progress.DataSource = progressData
@@ -532,19 +532,7 @@ Partial Public Class Form1 : Inherits XtraForm
             cbSageAccounts.Enabled = False
         End If
 
-        'Populate the DriveSelect ComboBox with the Drives attached to the system whereby,
-        'they can not be C:\ for the system drive nor CD/DVD ROM Drives
-        Dim dvc As IO.DriveInfo() = IO.DriveInfo.GetDrives()
-        For Each dvci As IO.DriveInfo In dvc
-            ' IsReady must be true before VolumeLabel is read on the next line, because an unready
-            ' drive has no readable label. Only the exact name "C:\" is excluded. Removable, fixed
-            ' and network drives all remain eligible.
-            If dvci.IsReady And dvci.Name <> "C:\" And dvci.DriveType <> IO.DriveType.CDRom Then
-                ' Items read like "E:\ - Backup". The drive root comes first, followed by the
-                ' label, which may be empty.
-                cbDestination.Properties.Items.Add(dvci.Name & " - " & dvci.VolumeLabel)
-            End If
-        Next
+        ListDestinationDrives()
 
         'https://github.com/PavelTorgashov/FastColoredTextBox/wiki/Quick-start-guide
 
@@ -564,10 +552,132 @@ Partial Public Class Form1 : Inherits XtraForm
         AddHandler queue.RunResultsUpdated, AddressOf RoboQueue_RunOperationResultsUpdated
         AddHandler queue.ListResultsUpdated, AddressOf RoboQueue_ListResultsUpdated
         AddHandler queue.OnCommandStarted, AddressOf RoboQueue_OnCommandStarted
-        AddHandler queue.RunCompleted, AddressOf RoboQueue_RunCompleted
+        AddHandler queue.RunCompleted, AddressOf Queue_OnCompleted
 
     End Sub
 
     Dim Errors As New ObservableCollection(Of FileError)
+
+    ''' <summary>
+    ''' Lists the drives that can be a destination, at load and again on Refresh.
+    ''' </summary>
+    Private Sub ListDestinationDrives()
+        cbDestination.Properties.Items.Clear()
+
+        'Populate the DriveSelect ComboBox with the Drives attached to the system whereby,
+        'they can not be C:\ for the system drive nor CD/DVD ROM Drives
+        Dim dvc As IO.DriveInfo() = IO.DriveInfo.GetDrives()
+        For Each dvci As IO.DriveInfo In dvc
+            ' IsReady must be true before VolumeLabel is read on the next line, because an unready
+            ' drive has no readable label. Only the exact name "C:\" is excluded. Removable, fixed
+            ' and network drives all remain eligible.
+            If dvci.IsReady And dvci.Name <> "C:\" And dvci.DriveType <> IO.DriveType.CDRom Then
+                ' Items read like "E:\ - Backup". The drive root comes first, followed by the
+                ' label, which may be empty.
+                cbDestination.Properties.Items.Add(dvci.Name & " - " & dvci.VolumeLabel)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Builds the tooltip shown over a control: a title, the text and, when showFooter is True, a footer
+    ''' under a separator.
+    ''' </summary>
+    Private Function CreateSuperToolTip(title As String, text As String, Optional footer As String = Nothing, Optional showFooter As Boolean = False) As SuperToolTip
+        Dim args As New SuperToolTipSetupArgs()
+        args.Title.Text = title
+        args.Contents.Text = text
+        If showFooter Then
+            args.ShowFooterSeparator = True
+            args.Footer.Text = footer
+        End If
+        Dim superToolTip As New SuperToolTip()
+        superToolTip.Setup(args)
+        Return superToolTip
+    End Function
+
+    ''' <summary>
+    ''' The items were added in BackupType order, so the selected index is the backup type.
+    ''' </summary>
+    Private Sub cbBackupType_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbBackupType.SelectedIndexChanged
+        SelectedBackupType = CType(cbBackupType.SelectedIndex, BackupType)
+        MirrorEnabled = SelectedBackupType = BackupType.Mirror
+        _RoboCopySettings.Mirror = MirrorEnabled
+    End Sub
+
+    Private Sub ToggleSwitchMode_Toggled(sender As Object, e As EventArgs) Handles ToggleSwitchMode.Toggled
+        GroupControl_Advanced.Visible = ToggleSwitchMode.IsOn
+        GroupControl_CustomSources.Visible = ToggleSwitchMode.IsOn
+    End Sub
+
+    Private Sub ToggleSwitchSkin_Toggled(sender As Object, e As EventArgs) Handles ToggleSwitchSkin.Toggled
+        If ToggleSwitchSkin.IsOn Then
+            DevExpress.LookAndFeel.UserLookAndFeel.Default.SetSkinStyle(DevExpress.LookAndFeel.SkinStyle.Office2019Black)
+        Else
+            DevExpress.LookAndFeel.UserLookAndFeel.Default.SetSkinStyle(DevExpress.LookAndFeel.SkinStyle.Office2019Colorful)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' "Select All" ticks every source that can be ticked; pressed again, it unticks them.
+    ''' </summary>
+    Private Sub GroupControl1_CustomButtonClick(sender As Object, e As DevExpress.XtraBars.Docking2010.BaseButtonEventArgs) Handles GroupControl1.CustomButtonClick
+        SelectAll = Not SelectAll
+        For Each source As CheckEdit In {cbDocuments, cbPictures, cbMusic, cbVideos, cbDesktop, cbDownloads, cbOutlook, cbEmClient, cbWindowsLiveMail, cbEdgeFavorites, cbChromeBookmarks, cbIEFavorites, cbSageAccounts, cbSystem}
+            If source.Enabled And Not source.ReadOnly Then source.Checked = SelectAll
+        Next
+    End Sub
+
+    Private Sub btnAddCustom_Click(sender As Object, e As EventArgs) Handles btnAddCustom.Click
+        Using folderDialog As New XtraFolderBrowserDialog With {.Description = "Choose a folder to back up"}
+            If folderDialog.ShowDialog() = DialogResult.OK Then
+                ListBoxControl_CustomSources.Items.Add(folderDialog.SelectedPath)
+            End If
+        End Using
+    End Sub
+
+    Private Sub SimpleContextButton_CustomSources_Delete_Click(sender As Object, e As ContextItemClickEventArgs) Handles SimpleContextButton_CustomSources_Delete.Click
+        ListBoxControl_CustomSources.Items.Remove(e.DataItem)
+    End Sub
+
+    ''' <summary>
+    ''' The custom sources are saved as a text file with one folder a line.
+    ''' </summary>
+    Private Sub btnSaveCustomPaths_Click(sender As Object, e As EventArgs) Handles btnSaveCustomPaths.Click
+        Using saveDialog As New XtraSaveFileDialog With {.Filter = "Text files (*.txt)|*.txt", .Title = "Save Custom Paths"}
+            If saveDialog.ShowDialog() = DialogResult.OK Then
+                File.WriteAllLines(saveDialog.FileName, ListBoxControl_CustomSources.Items.Cast(Of Object).Select(Function(item) item.ToString()))
+            End If
+        End Using
+    End Sub
+
+    Private Sub btnLoadCustomPaths_Click(sender As Object, e As EventArgs) Handles btnLoadCustomPaths.Click
+        Using openDialog As New XtraOpenFileDialog With {.Filter = "Text files (*.txt)|*.txt", .Title = "Load Custom Paths"}
+            If openDialog.ShowDialog() = DialogResult.OK Then
+                ListBoxControl_CustomSources.Items.Clear()
+                For Each customPath As String In File.ReadAllLines(openDialog.FileName)
+                    If customPath.Trim() <> "" Then ListBoxControl_CustomSources.Items.Add(customPath)
+                Next
+            End If
+        End Using
+    End Sub
+
+    Private Sub btnRefresh_Click(sender As Object, e As EventArgs) Handles btnRefresh.Click
+        ListDestinationDrives()
+    End Sub
+
+    ''' <summary>
+    ''' Without "/silent" the updater shows the user what it found.
+    ''' </summary>
+    Private Sub btnCheckForUpdates_Click(sender As Object, e As EventArgs) Handles btnCheckForUpdates.Click
+        System.Diagnostics.Process.Start(updaterModulePath)
+    End Sub
+
+    ''' <summary>
+    ''' The site is opened through explorer.exe, which hands an address to the default browser.
+    ''' </summary>
+    Private Sub btnDonate_Click(sender As Object, e As EventArgs) Handles btnDonate.Click, HyperlinkLabelControl1.Click
+        System.Diagnostics.Process.Start("explorer.exe", "https://" & HyperlinkLabelControl1.Text)
+    End Sub
 
 End Class

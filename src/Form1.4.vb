@@ -261,4 +261,176 @@ Partial Public Class Form1
 
     End Sub
 
+    ''' <summary>
+    ''' Queues one job that copies the source folder into destination\name with the options of
+    ''' _RoboCopySettings.
+    ''' </summary>
+    Private Sub AddJob(name As String, source As String, destination As String)
+        queue.AddCommand(CreateJob(name, source, destination))
+    End Sub
+
+    ''' <summary>
+    ''' Queues a job that copies only fileName from sourceDir, without the folder's subdirectories.
+    ''' Mirror is left off as it would also create the folder's whole directory tree.
+    ''' </summary>
+    Private Sub AddJobWithFile(name As String, sourceDir As String, fileName As String, destination As String)
+        Dim job As RoboCommand = CreateJob(name, sourceDir, destination)
+        job.CopyOptions.FileFilter = {fileName}
+        job.CopyOptions.CopySubdirectories = False
+        job.CopyOptions.CopySubdirectoriesIncludingEmpty = False
+        job.CopyOptions.Mirror = False
+        job.CopyOptions.Purge = False
+        queue.AddCommand(job)
+    End Sub
+
+    ''' <summary>
+    ''' A custom source is any folder the user picked; it is copied like the known folders.
+    ''' </summary>
+    Private Sub AddJobCustom(name As String, source As String, destination As String)
+        AddJob(name, source, destination)
+    End Sub
+
+    Private Function CreateJob(name As String, source As String, destination As String) As RoboCommand
+        Dim job As New RoboCommand With {.Name = name}
+        job.CopyOptions.Source = source
+        job.CopyOptions.Destination = Path.Combine(destination, name)
+        job.CopyOptions.CopySubdirectories = _RoboCopySettings.CopySubdirectories
+        job.CopyOptions.CopySubdirectoriesIncludingEmpty = _RoboCopySettings.CopySubdirectoriesIncludingEmpty
+        job.CopyOptions.Depth = _RoboCopySettings.Depth
+        job.CopyOptions.Mirror = _RoboCopySettings.Mirror
+        job.CopyOptions.Purge = _RoboCopySettings.Purge
+        job.RetryOptions.RetryCount = _RoboCopySettings.RetryCount
+        job.RetryOptions.RetryWaitTime = _RoboCopySettings.RetryWaitTime
+        job.LoggingOptions.VerboseOutput = _RoboCopySettings.VerboseOutput
+
+        AddHandler job.OnCommandError, AddressOf Job_OnCommandError
+        AddHandler job.OnError, AddressOf Job_OnError
+        AddHandler job.OnCommandCompleted, AddressOf Job_OnJobCompleted
+        AddHandler job.OnFileProcessed, AddressOf Job_OnFileProcessed
+        AddHandler job.OnCopyProgressChanged, AddressOf Job_OnCopyProgressChanged
+        AddHandler job.OnProgressEstimatorCreated, AddressOf Job_OnProgressEstimatorCreated
+        Return job
+    End Function
+
+    ''' <summary>
+    ''' Runs every queued job as a list-only analysis, then decides whether the backup can and needs to
+    ''' run and shows what it will copy and delete.
+    ''' </summary>
+    Private Async Function Analyze() As Task
+        CurrentJob = JobType.ListOnly
+        OpenLog()
+        SetProgressMonitor(True)
+        Await queue.StartAll_ListOnly()
+        SetProgressMonitor(False)
+
+        ' A mirror also counts what it will delete.
+        NothingToBackup = AnalysisResultsFiles_Copied = 0 And AnalysisResultsDirectories_Copied = 0 And
+            (Not MirrorEnabled Or (AnalysisResultsFiles_Extras = 0 And AnalysisResultsDirectories_Extras = 0))
+
+        Dim freeSpace As Long = New DriveInfo(cbDestination.SelectedItem.ToString.Substring(0, 3)).AvailableFreeSpace
+        NotEnoughSpace = AnalysisResultsBytes_Copied > freeSpace
+
+        ShowProgressRow(Global.Backup_Assist.ProgressData.DataType.Files, AnalysisResultsFiles_Copied, AnalysisResultsFiles_Extras)
+        ShowProgressRow(Global.Backup_Assist.ProgressData.DataType.Directories, AnalysisResultsDirectories_Copied, AnalysisResultsDirectories_Extras)
+        ShowProgressRow(Global.Backup_Assist.ProgressData.DataType.Size, AnalysisResultsBytes_Copied, AnalysisResultsBytes_Extras)
+
+        AnalysisSummary = New StringBuilder()
+        AnalysisSummary.AppendLine($"Files to copy: {AnalysisResultsFiles_Copied} of {AnalysisResultsFiles_Total}")
+        AnalysisSummary.AppendLine($"Directories to create: {AnalysisResultsDirectories_Copied} of {AnalysisResultsDirectories_Total}")
+        AnalysisSummary.AppendLine($"Size to copy: {ConvertBytes_Size(AnalysisResultsBytes_Copied)} of {ConvertBytes_Size(AnalysisResultsBytes_Total)}")
+        If MirrorEnabled Then
+            AnalysisSummary.AppendLine($"Files to delete: {AnalysisResultsFiles_Extras}")
+            AnalysisSummary.AppendLine($"Directories to delete: {AnalysisResultsDirectories_Extras}")
+        End If
+        AnalysisSummary.AppendLine($"Free space on the destination: {ConvertBytes_Size(freeSpace)}")
+
+        If cbShowAnalysisSummary.Checked Then
+            XtraMessageBox.Show(AnalysisSummary.ToString(), "Analysis Summary", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End If
+    End Function
+
+    Private Sub ShowProgressRow(type As Global.Backup_Assist.ProgressData.DataType, toCopy As Long, toDelete As Long)
+        Dim row As ProgressData = progressData.First(Function(p As ProgressData) p.Type = type)
+        row.Copied = toCopy
+        row.Extras = If(MirrorEnabled, toDelete, 0)
+        row.Percent = 0
+    End Sub
+
+    ''' <summary>
+    ''' Runs the queued jobs as a copy, one job at a time so that each job writes its own #EndJob, after
+    ''' the System backup when it is ticked.
+    ''' </summary>
+    Private Async Function Start() As Task
+        ' A cancel during the analysis stops the backup too.
+        If BackupStopped Then Return
+
+        CurrentJob = JobType.Copy
+        OpenLog()
+        SetProgressMonitor(True)
+        If cbSystem.Checked Then Await Task.Run(AddressOf BackupSystem)
+        queue.MaxConcurrentJobs = 1
+        Await queue.StartAll()
+        SetProgressMonitor(False)
+
+        ErrorsOccurred = queue.RunResults.FilesStatistic.Failed > 0
+    End Function
+
+    ''' <summary>
+    ''' Opens the log of this backup run; the analysis and the backup write to the same file, in a
+    ''' folder beside the backup.
+    ''' </summary>
+    Private Sub OpenLog()
+        If LogFile Is Nothing Then
+            LogPath = Path.Combine(Path.GetDirectoryName(destinationpath), "Logs")
+            LogFile = $"{paths.LoggedOnUser}_{DateTime.Now:dd-MM-yyyy_HHmmss}.log"
+            Directory.CreateDirectory(LogPath)
+        End If
+        Serilog_logger = New LoggerConfiguration().WriteTo.File(Path.Combine(LogPath, LogFile), outputTemplate:="{Message:lj}{NewLine}").CreateLogger()
+    End Sub
+
+    Private Sub SetProgressMonitor(running As Boolean)
+        btnCancelBackup.Enabled = running
+        GridControl_Progress.Enabled = running
+        pbFileProgress.Enabled = running
+        For Each label As LabelControl In {lblCurrentDirectoryTitle, lblCurrentDirectory, lblCurrentFileTitle, lblCurrentFile, lblCurrentSizeTitle, lblCurrentSize, lblCurrentFileProgressTitle, lblOverallJobProgressTitle}
+            label.Enabled = running
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Exports the registry's machine and user hives and the BCD store into destinationpath\System.
+    ''' </summary>
+    Private Sub BackupSystem()
+        Dim systemPath As String = Path.Combine(destinationpath, "System")
+        Directory.CreateDirectory(systemPath)
+        Serilog_logger.Information("#StartJob: System")
+        For Each key As String In {"HKEY_LOCAL_MACHINE", "HKEY_CURRENT_USER"}
+            Serilog_logger.Information($"reg export {key} exit code: " & RunCommand("reg", $"export {key} ""{Path.Combine(systemPath, key & ".reg")}"" /y"))
+        Next
+        Serilog_logger.Information("bcdedit /export exit code: " & RunCommand("bcdedit", $"/export ""{Path.Combine(systemPath, "BCD")}"""))
+        Serilog_logger.Information("#EndJob: System")
+        Serilog_logger.Information("")
+    End Sub
+
+    Private Function RunCommand(fileName As String, arguments As String) As Integer
+        Using command As Process = Process.Start(New ProcessStartInfo(fileName, arguments) With {.UseShellExecute = False, .CreateNoWindow = True})
+            command.WaitForExit()
+            Return command.ExitCode
+        End Using
+    End Function
+
+    Private Sub btnCancelBackup_Click(sender As Object, e As EventArgs) Handles btnCancelBackup.Click
+        BackupStopped = True
+        queue.StopAll()
+    End Sub
+
+    Private Sub btnShowLog_Click(sender As Object, e As EventArgs) Handles btnShowLog.Click
+        FastColoredTextBox1.Visible = True
+        btnShowLog.Visible = False
+    End Sub
+
+    Private Sub btnOpenBackupFolder_Click(sender As Object, e As EventArgs) Handles btnOpenBackupFolder.Click
+        Process.Start("explorer.exe", destinationpath)
+    End Sub
+
 End Class

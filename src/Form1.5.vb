@@ -123,17 +123,17 @@ Partial Public Class Form1
         GridControl_Progress.DataSource = Nothing
 
         ' After the queue ends, every row shows nothing left and 100%.
-        Dim itemFile As ProgressData = progressData.First(Function(p As ProgressData) p.Type = ProgressData.DataType.Files)
+        Dim itemFile As ProgressData = progressData.First(Function(p As ProgressData) p.Type = Global.Backup_Assist.ProgressData.DataType.Files)
         itemFile.Copied = 0
         itemFile.Extras = 0
         itemFile.Percent = 100
 
-        Dim itemDirs As ProgressData = progressData.First(Function(p As ProgressData) p.Type = ProgressData.DataType.Directories)
+        Dim itemDirs As ProgressData = progressData.First(Function(p As ProgressData) p.Type = Global.Backup_Assist.ProgressData.DataType.Directories)
         itemDirs.Copied = 0
         itemDirs.Extras = 0
         itemDirs.Percent = 100
 
-        Dim itemBytes As ProgressData = progressData.First(Function(p As ProgressData) p.Type = ProgressData.DataType.Size)
+        Dim itemBytes As ProgressData = progressData.First(Function(p As ProgressData) p.Type = Global.Backup_Assist.ProgressData.DataType.Size)
         itemBytes.Copied = 0
         itemBytes.Extras = 0
         itemBytes.Percent = 100
@@ -246,7 +246,7 @@ Partial Public Class Form1
 
         ' First throws if progressData has no row of this type, so one row per DataType must exist
         ' before a job starts.
-        Dim itemFile As ProgressData = progressData.First(Function(p As ProgressData) p.Type = ProgressData.DataType.Files)
+        Dim itemFile As ProgressData = progressData.First(Function(p As ProgressData) p.Type = Global.Backup_Assist.ProgressData.DataType.Files)
         itemFile.Copied = AnalysisResultsFiles_Copied - e.FilesStatistic.Copied
         ' Extras are only counted when mirroring. Otherwise the Extras column stays 0 and the
         ' percentage ignores them.
@@ -273,7 +273,7 @@ Partial Public Class Form1
             End If
         End If
 
-        Dim itemDirs As ProgressData = progressData.First(Function(p As ProgressData) p.Type = ProgressData.DataType.Directories)
+        Dim itemDirs As ProgressData = progressData.First(Function(p As ProgressData) p.Type = Global.Backup_Assist.ProgressData.DataType.Directories)
         itemDirs.Copied = AnalysisResultsDirectories_Copied - e.DirectoriesStatistic.Copied
         If MirrorEnabled = False Then
             itemDirs.Extras = 0
@@ -294,7 +294,7 @@ Partial Public Class Form1
             End If
         End If
 
-        Dim itemBytes As ProgressData = progressData.First(Function(p As ProgressData) p.Type = ProgressData.DataType.Size)
+        Dim itemBytes As ProgressData = progressData.First(Function(p As ProgressData) p.Type = Global.Backup_Assist.ProgressData.DataType.Size)
         itemBytes.Copied = AnalysisResultsBytes_Copied - e.BytesStatistic.Copied
         If MirrorEnabled = False Then
             itemBytes.Extras = 0
@@ -317,5 +317,94 @@ Partial Public Class Form1
 
     End Sub
 
+    ''' <summary>
+    ''' The estimate counts down what the analysis found, so it is only followed while copying.
+    ''' </summary>
+    Private Sub Job_OnProgressEstimatorCreated(sender As Object, e As ProgressEstimatorCreatedEventArgs)
+        If CurrentJob = JobType.Copy Then AddHandler e.ResultsEstimate.ValuesUpdated, AddressOf Job_OnProgressEstimatorUpdated
+    End Sub
+
+    Private Sub RoboQueue_OnCommandStarted(sender As Object, e As RoboQueueCommandStartedEventArgs)
+        Update_TextField(lblCurrentJob, e.Command.Name)
+        Update_TextField(lblCurrentOperation, If(CurrentJob = JobType.ListOnly, "Analyzing", "Backing up"))
+        Serilog_logger.Information("#StartJob: " & e.Command.Name)
+        Serilog_logger.Information("")
+    End Sub
+
+    ''' <summary>
+    ''' The analysis counters are the list-only totals of the jobs analysed so far.
+    ''' </summary>
+    Private Sub RoboQueue_ListResultsUpdated(sender As Object, e As ResultListUpdatedEventArgs)
+        Dim results = queue.ListResults
+        AnalysisResultsFiles_Total = results.FilesStatistic.Total
+        AnalysisResultsFiles_Copied = results.FilesStatistic.Copied
+        AnalysisResultsFiles_Skipped = results.FilesStatistic.Skipped
+        AnalysisResultsFiles_Extras = results.FilesStatistic.Extras
+        AnalysisResultsDirectories_Total = results.DirectoriesStatistic.Total
+        AnalysisResultsDirectories_Copied = results.DirectoriesStatistic.Copied
+        AnalysisResultsDirectories_Skipped = results.DirectoriesStatistic.Skipped
+        AnalysisResultsDirectories_Extras = results.DirectoriesStatistic.Extras
+        AnalysisResultsBytes_Total = results.BytesStatistic.Total
+        AnalysisResultsBytes_Copied = results.BytesStatistic.Copied
+        AnalysisResultsBytes_Skipped = results.BytesStatistic.Skipped
+        AnalysisResultsBytes_Extras = results.BytesStatistic.Extras
+        Update_TextField(lblCurrentSize, ConvertBytes_Size(AnalysisResultsBytes_Total))
+    End Sub
+
+    Private Sub RoboQueue_RunOperationResultsUpdated(sender As Object, e As ResultListUpdatedEventArgs)
+        Update_TextField(lblCurrentSize, ConvertBytes_Size(queue.RunResults.BytesStatistic.Copied))
+    End Sub
+
+    ''' <summary>
+    ''' The jobs' events come from worker threads, so the change is handed to the control's thread.
+    ''' </summary>
+    Private Sub Update_TextField(label As LabelControl, text As String)
+        If label.InvokeRequired Then
+            label.BeginInvoke(Sub() label.Text = text)
+        Else
+            label.Text = text
+        End If
+    End Sub
+
+    Private Sub Update_ProgressBar(progressBar As ProgressBarControl, value As Integer)
+        If progressBar.InvokeRequired Then
+            progressBar.BeginInvoke(Sub() progressBar.Position = value)
+        Else
+            progressBar.Position = value
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Cuts text to at most length characters, ending a cut one with "...".
+    ''' </summary>
+    Private Function ReturnShortString(text As String, length As Integer) As String
+        If text.Length <= length Then Return text
+        Return text.Substring(0, length - 3) & "..."
+    End Function
+
+    ''' <summary>
+    ''' A byte count as a readable size, e.g. 1536 as "1.5 KB".
+    ''' </summary>
+    Private Function ConvertBytes_Size(bytes As Long) As String
+        Dim units As String() = {"B", "KB", "MB", "GB", "TB"}
+        Dim size As Double = bytes
+        Dim unit As Integer = 0
+        While Math.Abs(size) >= 1024 And unit < units.Length - 1
+            size /= 1024
+            unit += 1
+        End While
+        Return size.ToString("0.##") & " " & units(unit)
+    End Function
+
+    ''' <summary>
+    ''' A processed directory's log line; its Size is the number of files in it.
+    ''' </summary>
+    Private Function DirString(directory As ProcessedFileInfo) As String
+        Return $"{directory.FileClass}: {directory.Name} ({directory.Size} files)"
+    End Function
+
+    Private Function FileString(file As ProcessedFileInfo) As String
+        Return $"{Space(5)}{file.FileClass}: {file.Name} ({ConvertBytes_Size(file.Size)})"
+    End Function
 
 End Class
