@@ -240,14 +240,6 @@ Public Class CheckEdit
             _tips.SuperTip = value
         End Set
     End Property
-    Public Property ToolTipController As ToolTipController
-        Get
-            Return _tips.Controller
-        End Get
-        Set(value As ToolTipController)
-            _tips.Controller = value
-        End Set
-    End Property
 
     ''' <summary>When True a click does not toggle the box; code can still set Checked.</summary>
     Public Property [ReadOnly] As Boolean
@@ -277,31 +269,13 @@ End Class
 
 Public Class TextEdit
     Inherits TextBox
-    Private ReadOnly _tips As TipBinding
 
     Public Sub New()
-        _tips = New TipBinding(Me)
         Properties = New RepositoryItemTextEdit() With {.Owner = Me}
         AddHandler Properties.Changed, AddressOf SyncProperty
     End Sub
 
     Public ReadOnly Property Properties As RepositoryItemTextEdit
-    Public Property SuperTip As SuperToolTip
-        Get
-            Return _tips.SuperTip
-        End Get
-        Set(value As SuperToolTip)
-            _tips.SuperTip = value
-        End Set
-    End Property
-    Public Property ToolTipController As ToolTipController
-        Get
-            Return _tips.Controller
-        End Get
-        Set(value As ToolTipController)
-            _tips.Controller = value
-        End Set
-    End Property
 
     ''' <summary>The text.</summary>
     Public Property EditValue As Object
@@ -361,11 +335,9 @@ End Class
 ''' <summary>A push-like CheckBox showing OnText / OffText; Toggled follows every change of IsOn.</summary>
 Public Class ToggleSwitch
     Inherits CheckBox
-    Private ReadOnly _tips As TipBinding
     Public Event Toggled As EventHandler
 
     Public Sub New()
-        _tips = New TipBinding(Me)
         Appearance = System.Windows.Forms.Appearance.Button
         TextAlign = ContentAlignment.MiddleCenter
         Properties = New RepositoryItemToggleSwitch() With {.Owner = Me}
@@ -374,22 +346,6 @@ Public Class ToggleSwitch
     End Sub
 
     Public ReadOnly Property Properties As RepositoryItemToggleSwitch
-    Public Property SuperTip As SuperToolTip
-        Get
-            Return _tips.SuperTip
-        End Get
-        Set(value As SuperToolTip)
-            _tips.SuperTip = value
-        End Set
-    End Property
-    Public Property ToolTipController As ToolTipController
-        Get
-            Return _tips.Controller
-        End Get
-        Set(value As ToolTipController)
-            _tips.Controller = value
-        End Set
-    End Property
     Public Property IsOn As Boolean
         Get
             Return Checked

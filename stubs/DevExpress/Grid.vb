@@ -55,10 +55,6 @@ Public Class GridControl
         End Set
     End Property
 
-    Public Sub RefreshDataSource()
-        RequestRefresh(True)
-    End Sub
-
     Friend Function GetList() As IList
         Dim ls = TryCast(_source, IListSource)
         Return If(ls IsNot Nothing, ls.GetList(), TryCast(_source, IList))
@@ -250,13 +246,6 @@ Public Class GridView
         Return If(p Is Nothing, Nothing, p.GetValue(row))
     End Function
 
-    Public Function GetRowCellDisplayText(rowHandle As Integer, fieldName As String) As String
-        Dim v = GetRowCellValue(rowHandle, fieldName)
-        Dim col = Columns(fieldName)
-        Dim pb = If(col Is Nothing, Nothing, TryCast(col.ColumnEdit, RepositoryItemProgressBar))
-        If pb IsNot Nothing Then Return pb.GetDisplayText(v)
-        Return If(v Is Nothing, "", v.ToString())
-    End Function
 
     ''' <summary>Rebuilds the DataGridView's columns (captions, widths, fonts, alignment) from Columns.</summary>
     Friend Sub SyncColumns(t As DataGridView, baseFont As Font)
