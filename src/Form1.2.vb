@@ -553,6 +553,7 @@ Partial Public Class Form1 : Inherits XtraForm
         AddHandler queue.ListResultsUpdated, AddressOf RoboQueue_ListResultsUpdated
         AddHandler queue.OnCommandStarted, AddressOf RoboQueue_OnCommandStarted
         AddHandler queue.RunCompleted, AddressOf Queue_OnCompleted
+        AddHandler queue.OnProgressEstimatorCreated, AddressOf RoboQueue_OnProgressEstimatorCreated
 
     End Sub
 

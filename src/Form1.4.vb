@@ -308,7 +308,6 @@ Partial Public Class Form1
         AddHandler job.OnCommandCompleted, AddressOf Job_OnJobCompleted
         AddHandler job.OnFileProcessed, AddressOf Job_OnFileProcessed
         AddHandler job.OnCopyProgressChanged, AddressOf Job_OnCopyProgressChanged
-        AddHandler job.OnProgressEstimatorCreated, AddressOf Job_OnProgressEstimatorCreated
         Return job
     End Function
 
@@ -323,8 +322,8 @@ Partial Public Class Form1
         Await queue.StartAll_ListOnly()
         SetProgressMonitor(False)
 
-        ' A mirror also counts what it will delete.
-        NothingToBackup = AnalysisResultsFiles_Copied = 0 And AnalysisResultsDirectories_Copied = 0 And
+        ' A mirror also counts what it will delete; with System ticked there is always its export to run.
+        NothingToBackup = Not cbSystem.Checked And AnalysisResultsFiles_Copied = 0 And AnalysisResultsDirectories_Copied = 0 And
             (Not MirrorEnabled Or (AnalysisResultsFiles_Extras = 0 And AnalysisResultsDirectories_Extras = 0))
 
         Dim freeSpace As Long = New DriveInfo(cbDestination.SelectedItem.ToString.Substring(0, 3)).AvailableFreeSpace
@@ -368,11 +367,16 @@ Partial Public Class Form1
         OpenLog()
         SetProgressMonitor(True)
         If cbSystem.Checked Then Await Task.Run(AddressOf BackupSystem)
-        queue.MaxConcurrentJobs = 1
-        Await queue.StartAll()
+        ' A cancel during the System export found no job running: none is started, and the log is closed.
+        If BackupStopped Then
+            Serilog_logger.Dispose()
+        Else
+            queue.MaxConcurrentJobs = 1
+            Await queue.StartAll()
+        End If
         SetProgressMonitor(False)
 
-        ErrorsOccurred = queue.RunResults.FilesStatistic.Failed > 0
+        ErrorsOccurred = queue.RunResults.Status.AnyHasErrors
     End Function
 
     ''' <summary>

@@ -318,9 +318,9 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' The estimate counts down what the analysis found, so it is only followed while copying.
+    ''' The queue's estimate counts down what the analysis found, so it is only followed while copying.
     ''' </summary>
-    Private Sub Job_OnProgressEstimatorCreated(sender As Object, e As ProgressEstimatorCreatedEventArgs)
+    Private Sub RoboQueue_OnProgressEstimatorCreated(sender As Object, e As ProgressEstimatorCreatedEventArgs)
         If CurrentJob = JobType.Copy Then AddHandler e.ResultsEstimate.ValuesUpdated, AddressOf Job_OnProgressEstimatorUpdated
     End Sub
 

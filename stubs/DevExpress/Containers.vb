@@ -16,10 +16,6 @@ End Enum
 
 Public Class BaseButtonEventArgs
     Inherits EventArgs
-    Public Sub New(button As IBaseButton)
-        Me.Button = button
-    End Sub
-    Public ReadOnly Property Button As IBaseButton
 End Class
 
 End Namespace
@@ -79,7 +75,6 @@ Namespace DevExpress.XtraEditors
 Public Class GroupControl
     Inherits GroupBox
     Implements ISupportInitialize
-    Private _location As GroupElementLocation
     Private ReadOnly _buttons As New List(Of Button)
     Public Event CustomButtonClick(sender As Object, e As BaseButtonEventArgs)
 
@@ -89,14 +84,8 @@ Public Class GroupControl
 
     Public ReadOnly Property CustomHeaderButtons As New BaseButtonCollection()
     Public Property GroupStyle As GroupStyle
+    ''' <summary>The buttons always follow the caption (AfterText).</summary>
     Public Property CustomHeaderButtonsLocation As GroupElementLocation
-        Get
-            Return _location
-        End Get
-        Set(value As GroupElementLocation)
-            _location = value : LayoutHeaderButtons()
-        End Set
-    End Property
 
     Private Sub BuildHeaderButtons()
         For Each b In _buttons
@@ -104,10 +93,9 @@ Public Class GroupControl
         Next
         _buttons.Clear()
         For Each hb In CustomHeaderButtons
-            Dim source = hb
             Dim b As New Button With {.Text = hb.Properties.Caption, .Name = "HeaderButton_" & hb.Properties.Caption,
                 .Tag = hb, .TabStop = False, .Enabled = hb.Properties.Enabled, .Visible = hb.Properties.Visible}
-            AddHandler b.Click, Sub() RaiseEvent CustomButtonClick(Me, New BaseButtonEventArgs(source))
+            AddHandler b.Click, Sub() RaiseEvent CustomButtonClick(Me, New BaseButtonEventArgs())
             _buttons.Add(b)
             Controls.Add(b)
             b.BringToFront()
@@ -119,12 +107,7 @@ Public Class GroupControl
         If _buttons.Count = 0 Then Return
         Dim h = Math.Max(20, Font.Height + 6)
         Dim widths = _buttons.Select(Function(b) TextRenderer.MeasureText(b.Text, b.Font).Width + 16).ToList()
-        Dim x As Integer
-        Select Case _location
-            Case GroupElementLocation.AfterText : x = 12 + TextRenderer.MeasureText(Text, Font).Width
-            Case GroupElementLocation.BeforeText : x = 4
-            Case Else : x = Width - 6 - widths.Sum() - 2 * (widths.Count - 1)
-        End Select
+        Dim x As Integer = 12 + TextRenderer.MeasureText(Text, Font).Width
         For i = 0 To _buttons.Count - 1
             _buttons(i).SetBounds(x, 0, widths(i), h)
             x += widths(i) + 2
@@ -169,22 +152,6 @@ Public Class ListBoxControl
             Return _list.Items.Count
         End Get
     End Property
-    Public Property SelectedIndex As Integer
-        Get
-            Return _list.SelectedIndex
-        End Get
-        Set(value As Integer)
-            _list.SelectedIndex = value
-        End Set
-    End Property
-    Public Property SelectedItem As Object
-        Get
-            Return _list.SelectedItem
-        End Get
-        Set(value As Object)
-            _list.SelectedItem = value
-        End Set
-    End Property
     Public ReadOnly Property ContextButtons As New ContextItemCollection()
 
     Private Sub BuildContextButtons()
@@ -207,7 +174,7 @@ Public Class ListBoxControl
     Private Sub OnContextClick(item As ContextItem)
         Dim idx = _list.SelectedIndex
         If idx < 0 OrElse idx >= _list.Items.Count Then Return
-        item.RaiseClick(Me, New ContextItemClickEventArgs(item, _list.Items(idx)))
+        item.RaiseClick(Me, New ContextItemClickEventArgs(_list.Items(idx)))
         PlaceContextButtons()
     End Sub
 

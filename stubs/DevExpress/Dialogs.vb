@@ -22,10 +22,6 @@ Friend Module DialogKit
     Friend Function Choices(buttons As MessageBoxButtons) As DialogResult()
         Select Case buttons
             Case MessageBoxButtons.OKCancel : Return {DialogResult.OK, DialogResult.Cancel}
-            Case MessageBoxButtons.AbortRetryIgnore : Return {DialogResult.Abort, DialogResult.Retry, DialogResult.Ignore}
-            Case MessageBoxButtons.YesNoCancel : Return {DialogResult.Yes, DialogResult.No, DialogResult.Cancel}
-            Case MessageBoxButtons.YesNo : Return {DialogResult.Yes, DialogResult.No}
-            Case MessageBoxButtons.RetryCancel : Return {DialogResult.Retry, DialogResult.Cancel}
             Case Else : Return {DialogResult.OK}
         End Select
     End Function
@@ -34,8 +30,8 @@ Friend Module DialogKit
         Return Choices(buttons).Length * (ButtonWidth + Gap) + Gap
     End Function
 
-    ''' <summary>One Button per choice ("OK", "Cancel", "Yes", ...), right-aligned at y; the first is the
-    ''' AcceptButton, Cancel (or No, or a lone OK) the CancelButton.</summary>
+    ''' <summary>One Button per choice ("OK", "Cancel"), right-aligned at y; the first is the
+    ''' AcceptButton, Cancel (or a lone OK) the CancelButton.</summary>
     Friend Function AddButtons(f As Form, buttons As MessageBoxButtons, y As Integer) As DialogResult()
         Dim results = Choices(buttons)
         Dim x = f.ClientSize.Width - results.Length * (ButtonWidth + Gap)
@@ -45,7 +41,7 @@ Friend Module DialogKit
             f.Controls.Add(b)
             x += ButtonWidth + Gap
             If f.AcceptButton Is Nothing Then f.AcceptButton = b
-            If r = DialogResult.Cancel OrElse (r = DialogResult.No AndAlso f.CancelButton Is Nothing) OrElse results.Length = 1 Then f.CancelButton = b
+            If r = DialogResult.Cancel OrElse results.Length = 1 Then f.CancelButton = b
         Next
         Return results
     End Function
@@ -79,14 +75,6 @@ End Module
 Public NotInheritable Class XtraMessageBox
     Private Sub New()
     End Sub
-
-    Public Shared Function Show(text As String, caption As String) As DialogResult
-        Return Show(text, caption, MessageBoxButtons.OK, MessageBoxIcon.None)
-    End Function
-
-    Public Shared Function Show(text As String, caption As String, buttons As MessageBoxButtons) As DialogResult
-        Return Show(text, caption, buttons, MessageBoxIcon.None)
-    End Function
 
     ''' <summary>A modal form: caption as title, the text in a Label, one Button per choice (no icon is shown).</summary>
     Public Shared Function Show(text As String, caption As String, buttons As MessageBoxButtons, icon As MessageBoxIcon) As DialogResult

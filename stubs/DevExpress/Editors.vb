@@ -289,7 +289,6 @@ Public Class TextEdit
 
     Private Sub SyncProperty(name As String)
         If name = "ReadOnly" Then [ReadOnly] = Properties.ReadOnly
-        If name = "Appearance" Then Properties.Appearance.ApplyTo(Me)
     End Sub
 End Class
 
@@ -367,7 +366,6 @@ Public Class ToggleSwitch
 
     Private Sub SyncProperty(name As String)
         If name = "Text" Then UpdateText()
-        If name = "ReadOnly" Then AutoCheck = Not Properties.ReadOnly
         If name = "Appearance" Then Properties.Appearance.ApplyTo(Me)
     End Sub
 End Class
@@ -377,7 +375,6 @@ Public Class ProgressBarControl
 
     Public Sub New()
         Properties = New RepositoryItemProgressBar() With {.Owner = Me}
-        AddHandler Properties.Changed, AddressOf SyncProperty
     End Sub
 
     Public ReadOnly Property Properties As RepositoryItemProgressBar
@@ -390,12 +387,6 @@ Public Class ProgressBarControl
             Value = Math.Max(Minimum, Math.Min(Maximum, v))
         End Set
     End Property
-
-    Private Sub SyncProperty(name As String)
-        If name <> "Range" Then Return
-        Maximum = Math.Max(Properties.Maximum, Properties.Minimum)
-        Minimum = Properties.Minimum
-    End Sub
 End Class
 
 End Namespace

@@ -4,17 +4,13 @@
 Namespace DevExpress.LookAndFeel
 
 Public NotInheritable Class SkinStyle
-    Public Shared ReadOnly Office2019Black As New SkinStyle("Office 2019 Black", True)
-    Public Shared ReadOnly Office2019Colorful As New SkinStyle("Office 2019 Colorful", False)
+    Public Shared ReadOnly Office2019Black As New SkinStyle(True)
+    Public Shared ReadOnly Office2019Colorful As New SkinStyle(False)
 
-    Private Sub New(name As String, dark As Boolean)
-        Me.Name = name : IsDark = dark
+    Private Sub New(dark As Boolean)
+        IsDark = dark
     End Sub
-    Public ReadOnly Property Name As String
     Friend ReadOnly Property IsDark As Boolean
-    Public Overrides Function ToString() As String
-        Return Name
-    End Function
 End Class
 
 Public Class UserLookAndFeel
@@ -23,17 +19,6 @@ Public Class UserLookAndFeel
     Private _style As SkinStyle = SkinStyle.Office2019Colorful
 
     Public Shared ReadOnly Property [Default] As New UserLookAndFeel()
-
-    Public ReadOnly Property ActiveSkinStyle As SkinStyle
-        Get
-            Return _style
-        End Get
-    End Property
-    Public ReadOnly Property ActiveSkinName As String
-        Get
-            Return _style.Name
-        End Get
-    End Property
 
     ''' <summary>Recolours every open form and its child controls; forms opened later take the style on Load.</summary>
     Public Sub SetSkinStyle(style As SkinStyle)

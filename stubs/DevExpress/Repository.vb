@@ -31,9 +31,7 @@ End Enum
 
 Public Class EditorButton
     Public Sub New(kind As ButtonPredefines)
-        Me.Kind = kind
     End Sub
-    Public Property Kind As ButtonPredefines
 End Class
 
 End Namespace
@@ -132,26 +130,11 @@ End Class
 
 Public Class RepositoryItemProgressBar
     Inherits RepositoryItem
-    Private _min As Integer = 0, _max As Integer = 100
     Public Property ShowTitle As Boolean
     Public Property PercentView As Boolean = True
     Public ReadOnly Property DisplayFormat As New FormatInfo()
     Public Property Minimum As Integer
-        Get
-            Return _min
-        End Get
-        Set(value As Integer)
-            _min = value : OnChanged("Range")
-        End Set
-    End Property
-    Public Property Maximum As Integer
-        Get
-            Return _max
-        End Get
-        Set(value As Integer)
-            _max = value : OnChanged("Range")
-        End Set
-    End Property
+    Public Property Maximum As Integer = 100
 
     ''' <summary>Share of the Minimum..Maximum range the value fills, 0 to 1.</summary>
     Friend Function GetFraction(value As Object) As Double
@@ -161,8 +144,8 @@ Public Class RepositoryItemProgressBar
         Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is FormatException
             Return 0
         End Try
-        If _max <= _min Then Return 0
-        Return Math.Max(0, Math.Min(1, (v - _min) / (_max - _min)))
+        If Maximum <= Minimum Then Return 0
+        Return Math.Max(0, Math.Min(1, (v - Minimum) / (Maximum - Minimum)))
     End Function
 
     ''' <summary>The bar's title: DisplayFormat when set, else the percentage (PercentView) or the value.</summary>

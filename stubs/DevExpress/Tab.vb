@@ -43,16 +43,6 @@ Public Class XtraTabControl
         End Set
     End Property
 
-    Public Shadows Property SelectedIndex As Integer
-        Get
-            Return MyBase.SelectedIndex
-        End Get
-        Set(value As Integer)
-            If value >= 0 AndAlso value < TabPages.Count AndAlso Not IsEnabledPage(TabPages(value)) Then Return
-            MyBase.SelectedIndex = value
-        End Set
-    End Property
-
     Private Shared Function IsEnabledPage(p As TabPage) As Boolean
         Dim x = TryCast(p, XtraTabPage)
         Return x Is Nothing OrElse x.PageEnabled

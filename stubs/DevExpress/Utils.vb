@@ -20,8 +20,6 @@ Public Enum GroupStyle
 End Enum
 
 Public Enum GroupElementLocation
-    [Default]
-    BeforeText
     AfterText
 End Enum
 
@@ -51,7 +49,6 @@ Public Class AppearanceOptions
     Public Property UseFont As Boolean
     Public Property UseTextOptions As Boolean
     Public Property UseBackColor As Boolean
-    Public Property UseForeColor As Boolean
 End Class
 
 Public Class TextOptions
@@ -198,8 +195,6 @@ Public Class ToolTipController
     Inherits Component
     Friend ReadOnly Tip As New ToolTip()
 
-    Public Sub New()
-    End Sub
     Public Sub New(container As IContainer)
         If container IsNot Nothing Then container.Add(Me)
     End Sub
@@ -286,10 +281,9 @@ End Class
 
 Public Class ContextItemClickEventArgs
     Inherits EventArgs
-    Public Sub New(item As ContextItem, dataItem As Object)
-        Me.Item = item : Me.DataItem = dataItem
+    Public Sub New(dataItem As Object)
+        Me.DataItem = dataItem
     End Sub
-    Public ReadOnly Property Item As ContextItem
     Public ReadOnly Property DataItem As Object
 End Class
 
@@ -329,15 +323,11 @@ End Namespace
 
 Namespace DevExpress.Utils.Svg
 
-''' <summary>Keeps the SVG text only; nothing is rendered.</summary>
+''' <summary>Nothing is kept or rendered.</summary>
 Public Class SvgImage
-    Public Sub New()
-    End Sub
     ' A .resx file reference creates the image from the file's stream.
     Public Sub New(stream As Stream)
-        SvgText = New StreamReader(stream).ReadToEnd()
     End Sub
-    Friend Property SvgText As String = ""
 End Class
 
 End Namespace

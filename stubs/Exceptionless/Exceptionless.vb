@@ -8,11 +8,9 @@ Imports System.Text
 
 Namespace Exceptionless
 
+    ''' <summary>Without a server there are no sessions to keep.</summary>
     Public Class ExceptionlessConfiguration
-        Public ReadOnly Property SessionsEnabled As Boolean
-
         Public Sub UseSessions()
-            _SessionsEnabled = True
         End Sub
     End Class
 
@@ -58,28 +56,25 @@ Namespace Exceptionless
             If ex IsNot Nothing Then SubmitEvent(Models.Event.FromException(ex), unhandled)
         End Sub
 
-        ''' <summary>Raises SubmittingEvent, then keeps the event as a report unless cancelled.
-        ''' Returns the report's path, or Nothing when cancelled or not written.</summary>
-        Public Function SubmitEvent(ev As Models.Event, Optional isUnhandledError As Boolean = False) As String
+        ''' <summary>Raises SubmittingEvent, then keeps the event as a report unless cancelled.</summary>
+        Public Sub SubmitEvent(ev As Models.Event, Optional isUnhandledError As Boolean = False)
             Dim args As New EventSubmittingEventArgs(ev, isUnhandledError)
             Try
                 RaiseEvent SubmittingEvent(Me, args)
             Catch ex As Exception
                 Console.Error.WriteLine("Exceptionless stand-in: SubmittingEvent handler failed: " & ex.ToString())
             End Try
-            If args.Cancel Then Return Nothing
+            If args.Cancel Then Return
             Try
                 SyncLock gate
                     Directory.CreateDirectory(ReportsFolder)
                     Dim file = Path.Combine(ReportsFolder, DateTime.Now.ToString("yyyyMMdd-HHmmss-fff") & "-" & Guid.NewGuid().ToString() & ".txt")
                     System.IO.File.WriteAllText(file, ev.ToReport(isUnhandledError), New UTF8Encoding(False))
-                    Return file
                 End SyncLock
             Catch ex As Exception
                 Console.Error.WriteLine("Exceptionless stand-in: report not written: " & ex.Message)
-                Return Nothing
             End Try
-        End Function
+        End Sub
     End Class
 
     Public Class EventBuilder
@@ -108,8 +103,8 @@ Namespace Exceptionless
 
     Public Module ExceptionlessExtensions
         <Extension>
-        Public Function ToExceptionless(exception As Exception, Optional client As ExceptionlessClient = Nothing) As EventBuilder
-            Return New EventBuilder(If(client, ExceptionlessClient.Default), Models.Event.FromException(exception))
+        Public Function ToExceptionless(exception As Exception) As EventBuilder
+            Return New EventBuilder(ExceptionlessClient.Default, Models.Event.FromException(exception))
         End Function
     End Module
 

@@ -53,16 +53,6 @@ Namespace FastColoredTextBoxNS
             End Set
         End Property
 
-        ''' <summary>The shown text.</summary>
-        Public Overrides Property Text As String
-            Get
-                Return box.Text
-            End Get
-            Set(value As String)
-                box.Text = value
-            End Set
-        End Property
-
         ''' <summary>Shows the file's text; the file may still be open for writing elsewhere.</summary>
         Public Sub OpenBindingFile(fileName As String, enc As System.Text.Encoding)
             Using fs As New FileStream(fileName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite Or FileShare.Delete),
@@ -97,13 +87,9 @@ Namespace FastColoredTextBoxNS
         End Sub
     End Class
 
-    ''' <summary>Colours of the editor's markers (kept only).</summary>
+    ''' <summary>Colours of the editor's markers; the designer sets it and nothing reads it.</summary>
     <TypeConverter(GetType(ServiceColorsConverter))>
     Public Class ServiceColors
-        Public Property CollapseMarkerForeColor As Color = Color.Silver
-        Public Property CollapseMarkerBackColor As Color = Color.White
-        Public Property ExpandMarkerForeColor As Color = Color.Red
-        Public Property ExpandMarkerBackColor As Color = Color.White
     End Class
 
     ''' <summary>Reads ServiceColors from a resource string (an empty one gives the defaults).</summary>

@@ -10,34 +10,25 @@ Namespace RoboSharp
         ''' <summary>One readable line: time, code, action, path and description.</summary>
         Public ReadOnly Property [Error] As String
         Public ReadOnly Property ErrorPath As String
-        ''' <summary>Win32 code taken from the HResult when it carries one, else the HResult.</summary>
-        Public ReadOnly Property ErrorCode As Integer
         ''' <summary>The exception's HResult.</summary>
         Public ReadOnly Property SignedErrorCode As Integer
         Public ReadOnly Property ErrorDescription As String
 
-        Public Sub New([error] As String, errorPath As String, errorCode As Integer, signedErrorCode As Integer, errorDescription As String)
+        Public Sub New([error] As String, errorPath As String, signedErrorCode As Integer, errorDescription As String)
             Me.Error = [error]
             Me.ErrorPath = errorPath
-            Me.ErrorCode = errorCode
             Me.SignedErrorCode = signedErrorCode
             Me.ErrorDescription = errorDescription
         End Sub
-
-        Public Overrides Function ToString() As String
-            Return [Error]
-        End Function
     End Class
 
     ''' <summary>The command itself could not run (for example the source folder is missing).</summary>
     Public Class CommandErrorEventArgs
         Inherits EventArgs
         Public ReadOnly Property [Error] As String
-        Public ReadOnly Property Exception As Exception
 
-        Public Sub New([error] As String, exception As Exception)
+        Public Sub New([error] As String)
             Me.Error = [error]
-            Me.Exception = exception
         End Sub
     End Class
 
@@ -108,21 +99,14 @@ Namespace RoboSharp.EventArgObjects
     Public Class RoboQueueCommandStartedEventArgs
         Inherits EventArgs
         Public ReadOnly Property Command As RoboCommand
-        Public ReadOnly Property StartTime As DateTime
 
-        Public Sub New(command As RoboCommand, startTime As DateTime)
+        Public Sub New(command As RoboCommand)
             Me.Command = command
-            Me.StartTime = startTime
         End Sub
     End Class
 
     Public Class ResultListUpdatedEventArgs
         Inherits EventArgs
-        Public ReadOnly Property NewResult As RoboCopyResults
-
-        Public Sub New(newResult As RoboCopyResults)
-            Me.NewResult = newResult
-        End Sub
     End Class
 
     Public Class ProgressEstimatorCreatedEventArgs

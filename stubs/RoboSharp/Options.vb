@@ -28,8 +28,6 @@ Namespace RoboSharp
     End Class
 
     Public Class LoggingOptions
-        ''' <summary>/L: report what a copy would do and change nothing on disk.</summary>
-        Public Property ListOnly As Boolean
         ''' <summary>/V: accepted; every entry is reported through OnFileProcessed anyway.</summary>
         Public Property VerboseOutput As Boolean
     End Class

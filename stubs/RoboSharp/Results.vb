@@ -6,7 +6,6 @@ Namespace RoboSharp
     Public Enum FileClassType
         NewDir
         File
-        SystemMessage
     End Enum
 
     ''' <summary>One directory or file entry as classed by a run.</summary>
@@ -18,9 +17,6 @@ Namespace RoboSharp
         Public Property Name As String = ""
         ''' <summary>File: size in bytes. Directory: number of files in it.</summary>
         Public Property Size As Long
-
-        Public Sub New()
-        End Sub
 
         Friend Sub New(type As FileClassType, fileClass As String, name As String, size As Long)
             Me.FileClassType = type
@@ -117,11 +113,6 @@ Namespace RoboSharp
         Public Property SpeedStatistic As New SpeedStatistic()
         Public Property StartTime As DateTime
         Public Property EndTime As DateTime
-        Public ReadOnly Property TimeSpan As TimeSpan
-            Get
-                Return EndTime - StartTime
-            End Get
-        End Property
         ''' <summary>Bytes really written (0 for a list-only run); the base of the speed figures.</summary>
         Friend BytesTransferred As Long
     End Class
@@ -191,14 +182,6 @@ Namespace RoboSharp
             Next
             Return s
         End Function
-
-        Public ReadOnly Property Count As Integer
-            Get
-                SyncLock _lock
-                    Return _list.Count
-                End SyncLock
-            End Get
-        End Property
 
         Public ReadOnly Property FilesStatistic As Statistic
             Get

@@ -25,13 +25,6 @@ Namespace RoboSharp
 
         Private _running As Integer
         Private ReadOnly _stopSignal As New ManualResetEventSlim(False)
-        Private _lastResults As RoboCopyResults
-
-        Public ReadOnly Property IsRunning As Boolean
-            Get
-                Return Thread.VolatileRead(_running) = 1
-            End Get
-        End Property
 
         ''' <summary>Ends the running copy or list: the current file stops between chunks and its partial copy is deleted.</summary>
         Public Sub [Stop]()
@@ -41,19 +34,6 @@ Namespace RoboSharp
         Friend Sub ResetStop()
             _stopSignal.Reset()
         End Sub
-
-        ''' <summary>Runs once on a worker thread, as a copy or as a list-only run per LoggingOptions.ListOnly.</summary>
-        Public Function Start() As Task
-            If IsRunning Then Throw New InvalidOperationException("The command is already running.")
-            ResetStop()
-            Dim listOnly As Boolean = LoggingOptions.ListOnly
-            Return Task.Run(Sub() Execute(listOnly))
-        End Function
-
-        ''' <summary>The results of the last run (Nothing before the first one).</summary>
-        Public Function GetResults() As RoboCopyResults
-            Return _lastResults
-        End Function
 
 #Region "Run state"
         Private Const ChunkSize As Integer = 1048576
@@ -94,7 +74,7 @@ Namespace RoboSharp
                     Run()
                 Catch ex As Exception
                     _fatal = True
-                    RaiseEvent OnCommandError(Me, New CommandErrorEventArgs("ERROR : " & ex.Message, ex))
+                    RaiseEvent OnCommandError(Me, New CommandErrorEventArgs("ERROR : " & ex.Message))
                 End Try
                 r.EndTime = DateTime.Now
                 Dim f = r.FilesStatistic, d = r.DirectoriesStatistic
@@ -107,7 +87,6 @@ Namespace RoboSharp
                 r.Status = New RoboCopyExitStatus(code, Stopping)
                 r.RoboCopyErrors = _errors.ToArray()
                 r.SpeedStatistic = SpeedStatistic.Compute(r.BytesTransferred, r.EndTime - r.StartTime)
-                _lastResults = r
             Finally
                 _buffer = Nothing
                 _estimator = Nothing
@@ -123,13 +102,13 @@ Namespace RoboSharp
             If src = "" OrElse Not Directory.Exists(src) Then
                 _fatal = True
                 Dim msg As String = "ERROR : Source directory does not exist: " & If(src = "", "(none given)", src)
-                RaiseEvent OnCommandError(Me, New CommandErrorEventArgs(msg, New DirectoryNotFoundException(msg)))
+                RaiseEvent OnCommandError(Me, New CommandErrorEventArgs(msg))
                 Return
             End If
             If dst = "" OrElse File.Exists(dst) Then
                 _fatal = True
                 Dim msg As String = "ERROR : Invalid destination directory: " & If(dst = "", "(none given)", dst)
-                RaiseEvent OnCommandError(Me, New CommandErrorEventArgs(msg, New IOException(msg)))
+                RaiseEvent OnCommandError(Me, New CommandErrorEventArgs(msg))
                 Return
             End If
 
@@ -383,7 +362,7 @@ Namespace RoboSharp
             Dim code As Integer = If((hr And &HFFFF0000) = &H80070000, hr And &HFFFF, hr)
             Dim line As String = String.Format("{0:yyyy/MM/dd HH:mm:ss} ERROR {1} (0x{2:X8}) {3} {4} : {5}",
                                                DateTime.Now, code, hr, action, path, ex.Message)
-            Dim e As New ErrorEventArgs(line, path, code, hr, ex.Message)
+            Dim e As New ErrorEventArgs(line, path, hr, ex.Message)
             _errors.Add(e)
             RaiseEvent OnError(Me, e)
         End Sub

@@ -2,6 +2,7 @@
 ' It is not the real RoboSharp library. This file: RoboQueue, which runs a list of RoboCommands.
 Imports System.Threading
 Imports RoboSharp.EventArgObjects
+Imports RoboSharp.Interfaces
 
 Namespace RoboSharp
 
@@ -20,11 +21,14 @@ Namespace RoboSharp
         Private _running As Integer
         Private _listResults As New RoboQueueResults()
         Private _runResults As New RoboQueueResults()
+        Private _estimator As QueueProgressEstimator
 
         Public Event OnCommandStarted(sender As Object, e As RoboQueueCommandStartedEventArgs)
         Public Event RunCompleted(sender As Object, e As RoboQueueCompletedEventArgs)
         Public Event ListResultsUpdated(sender As Object, e As ResultListUpdatedEventArgs)
         Public Event RunResultsUpdated(sender As Object, e As ResultListUpdatedEventArgs)
+        ''' <summary>Raised as each run starts: its estimate sums all the commands' counts.</summary>
+        Public Event OnProgressEstimatorCreated(sender As Object, e As ProgressEstimatorCreatedEventArgs)
 
         ''' <summary>0 = all at once, 1 = one at a time (default).</summary>
         Public Property MaxConcurrentJobs As Integer = 1
@@ -35,6 +39,7 @@ Namespace RoboSharp
                 If IsRunning Then Throw New InvalidOperationException("Commands cannot be added while the queue is running.")
                 _commands.Add(cmd)
             End SyncLock
+            AddHandler cmd.OnProgressEstimatorCreated, Sub(s, e) AddHandler e.ResultsEstimate.ValuesUpdated, Sub(x, counts) _estimator.Update(cmd, counts)
         End Sub
 
         Public ReadOnly Property ListCount As Integer
@@ -103,6 +108,8 @@ Namespace RoboSharp
 
         Private Sub RunQueue(cmds As RoboCommand(), listOnly As Boolean, results As RoboQueueResults, ctx As SynchronizationContext)
             Try
+                _estimator = New QueueProgressEstimator()
+                RaiseEvent OnProgressEstimatorCreated(Me, New ProgressEstimatorCreatedEventArgs(_estimator))
                 Dim limit As Integer = If(MaxConcurrentJobs <= 0, Math.Max(1, cmds.Length), MaxConcurrentJobs)
                 Dim gate As New SemaphoreSlim(limit)
                 Dim tasks As New List(Of Task)
@@ -143,19 +150,39 @@ Namespace RoboSharp
         End Sub
 
         Private Sub RunOne(cmd As RoboCommand, listOnly As Boolean, results As RoboQueueResults)
-            RaiseEvent OnCommandStarted(Me, New RoboQueueCommandStartedEventArgs(cmd, DateTime.Now))
+            RaiseEvent OnCommandStarted(Me, New RoboQueueCommandStartedEventArgs(cmd))
             Dim r As RoboCopyResults = cmd.Execute(listOnly)
             results.Add(r)
             If listOnly Then
-                RaiseEvent ListResultsUpdated(Me, New ResultListUpdatedEventArgs(r))
+                RaiseEvent ListResultsUpdated(Me, New ResultListUpdatedEventArgs())
             Else
-                RaiseEvent RunResultsUpdated(Me, New ResultListUpdatedEventArgs(r))
+                RaiseEvent RunResultsUpdated(Me, New ResultListUpdatedEventArgs())
             End If
         End Sub
 
         Private Sub RaiseRunCompleted(args As RoboQueueCompletedEventArgs)
             RaiseEvent RunCompleted(Me, args)
         End Sub
+
+        ''' <summary>Hands out the sums of the commands' latest counts to ValuesUpdated handlers.</summary>
+        Private Class QueueProgressEstimator
+            Implements IProgressEstimator
+
+            Private ReadOnly _latest As New Dictionary(Of RoboCommand, IProgressEstimatorUpdateEventArgs)
+
+            Public Event ValuesUpdated(sender As Object, e As IProgressEstimatorUpdateEventArgs) Implements IProgressEstimator.ValuesUpdated
+
+            Public Sub Update(cmd As RoboCommand, counts As IProgressEstimatorUpdateEventArgs)
+                SyncLock _latest
+                    _latest(cmd) = counts
+                    Dim files As New Statistic(), directories As New Statistic(), bytes As New Statistic()
+                    For Each c In _latest.Values
+                        files.Add(c.FilesStatistic) : directories.Add(c.DirectoriesStatistic) : bytes.Add(c.BytesStatistic)
+                    Next
+                    RaiseEvent ValuesUpdated(Me, New IProgressEstimatorUpdateEventArgs(files, directories, bytes))
+                End SyncLock
+            End Sub
+        End Class
 
     End Class
 

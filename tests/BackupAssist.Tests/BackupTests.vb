@@ -40,7 +40,7 @@ Public Class BackupTests
     ''' The last #Summary block of the log: the copy's when there was one.
     ''' </summary>
     Private Shared Function LastSummary(window As Form1) As String
-        Dim log As String = window.FastColoredTextBox1.Text
+        Dim log As String = TextOf(window.FastColoredTextBox1)
         Return log.Substring(log.LastIndexOf("#Summary"))
     End Function
 
@@ -52,16 +52,22 @@ Public Class BackupTests
         WriteFiles(custom, "d.txt")
         Dim drive As String = MountDrive("/b1")
         Dim messages As New List(Of String)
+        Dim lefts As New List(Of Long)
         RunBackup(drive, Sub(window)
                              window.cbDocuments.Checked = True
                              Member(Of ListBoxControl)(window, "ListBoxControl_CustomSources").Items.Add(custom)
                              window.cbShowAnalysisSummary.Checked = True
+                             ' Every value that the progress monitor's Files row shows as left to copy.
+                             Dim files As ProgressData = Member(Of IEnumerable(Of ProgressData))(window, "progressData").First(Function(row) row.Type = ProgressData.DataType.Files)
+                             AddHandler CType(files, ComponentModel.INotifyPropertyChanged).PropertyChanged, Sub(sender, e) If e.PropertyName = "Copied" Then lefts.Add(files.Copied)
                          End Sub,
                   Sub(window, finished)
                       Assert.Equal("Backup Completed", finished)
                       Assert.Contains("Files to copy: 4 of 4", messages.Single())
                       Assert.Contains("Copied: 4" & vbLf, LastSummary(window).Replace(vbCr, ""))
-                      Assert.Contains("#EndJob: Documents", window.FastColoredTextBox1.Text)
+                      Assert.Contains("#EndJob: Documents", TextOf(window.FastColoredTextBox1))
+                      ' From the analysis's 4, the Files row counts down once over both jobs.
+                      Assert.Equal({4L, 3L, 2L, 1L, 0L}, lefts.Skip(lefts.IndexOf(4)))
                   End Sub, messages)
         For Each copy As String In {"Documents/a.txt", "Documents/one/b.txt", "Documents/one/two/c.txt", "Custom Source (1)/d.txt"}
             Assert.True(File.Exists(Path.Combine(BackupFolder("/b1"), copy)), copy)
@@ -73,7 +79,7 @@ Public Class BackupTests
                   Sub(window, finished)
                       Assert.Equal("Backup Completed", finished)
                       Assert.Contains("Copied: 1" & vbLf, LastSummary(window).Replace(vbCr, ""))
-                      Assert.Contains("Newer: b.txt", window.FastColoredTextBox1.Text)
+                      Assert.Contains("Newer: b.txt", TextOf(window.FastColoredTextBox1))
                   End Sub)
         Assert.Equal("changed", File.ReadAllText(Path.Combine(BackupFolder("/b1"), "Documents", "one", "b.txt")))
     End Sub
@@ -145,19 +151,29 @@ Public Class BackupTests
     End Sub
 
     <Fact>
-    Public Sub AFileThatCannotBeCopiedEndsWithErrorsAndIsInTheLog()
+    Public Sub AFolderOrAFileThatCannotBeCopiedEndsWithErrorsAndTheFileIsInTheLog()
         ResetHome("Documents")
         WriteFiles(Documents, "a.txt", "locked.txt")
         Dim drive As String = MountDrive("/b5")
         RunBackup(drive, Sub(window) window.cbDocuments.Checked = True, Sub(window, finished) Assert.Equal("Backup Completed", finished))
+        ' A new empty folder that cannot be made in the locked copy of Documents: no file fails.
+        Dim lockedFolder As String = Path.Combine(BackupFolder("/b5"), "Documents")
+        Directory.CreateDirectory(Path.Combine(Documents, "empty"))
+        Assert.Equal(0, Run("chattr", $"+i ""{lockedFolder}"""))
+        Try
+            RunBackup(drive, Sub(window) window.cbDocuments.Checked = True, Sub(window, finished) Assert.Equal("Backup Completed With Errors", finished))
+        Finally
+            Run("chattr", $"-i ""{lockedFolder}""")
+        End Try
         Dim locked As String = Path.Combine(BackupFolder("/b5"), "Documents", "locked.txt")
         File.SetLastWriteTime(Path.Combine(Documents, "locked.txt"), DateTime.Now.AddMinutes(1))
         Assert.Equal(0, Run("chattr", $"+i ""{locked}"""))
         RunBackup(drive, Sub(window) window.cbDocuments.Checked = True,
                   Sub(window, finished)
                       Assert.Equal("Backup Completed With Errors", finished)
-                      Assert.Contains("Error Path: ", window.FastColoredTextBox1.Text)
-                      Assert.Contains("locked.txt", window.FastColoredTextBox1.Text.Substring(window.FastColoredTextBox1.Text.IndexOf("Warnings:")))
+                      Dim log As String = TextOf(window.FastColoredTextBox1)
+                      Assert.Contains("Error Path: ", log)
+                      Assert.Contains("locked.txt", log.Substring(log.IndexOf("Warnings:")))
                   End Sub)
         Run("chattr", $"-i ""{locked}""")
     End Sub
@@ -182,13 +198,41 @@ Public Class BackupTests
     End Sub
 
     <Fact>
-    Public Sub TheFinishedPageShowsTheLogOpensTheFolderAndTheSystemAndShutdownRun()
+    Public Sub CancelDuringTheSystemExportCopiesNoJobAndClosesTheLog()
         ResetHome("Documents")
         WriteFiles(Documents, "a.txt")
+        Dim drive As String = MountDrive("/b8")
+        ' A slow reg first on PATH keeps the System export running while Cancel is pressed.
+        Dim slow As String = Path.Combine(Path.GetTempPath(), "slow-reg")
+        Run("sh", $"-c ""mkdir -p {slow} && printf '#!/bin/sh\nsleep 2\n' > {slow}/reg && chmod +x {slow}/reg""")
+        Dim pathBefore As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", slow & ":" & pathBefore)
+        Try
+            RunOnUiThread(Sub()
+                              Dim window As Form1 = OpenMainWindow()
+                              window.cbDocuments.Checked = True
+                              window.cbSystem.Checked = True
+                              window.cbDestination.SelectedItem = drive
+                              window.btnStart.PerformClick()
+                              WaitFor(Function() window.XtraTabPage_AnalyzeBackup.Text = "Backup")
+                              window.btnCancelBackup.PerformClick()
+                              WaitFor(Function() window.XtraTabControl1.SelectedTabPage Is window.XtraTabPage_Finished)
+                              Assert.Equal("Backup Cancelled", window.lblFinished.Text)
+                          End Sub)
+        Finally
+            Environment.SetEnvironmentVariable("PATH", pathBefore)
+        End Try
+        Assert.False(Directory.Exists(Path.Combine(BackupFolder("/b8"), "Documents")))
+        ' The log is closed: it opens for writing with no sharing.
+        File.Open(Directory.GetFiles(Path.Combine("/b8", "Backup", Environment.MachineName, "Logs")).Single(), FileMode.Open, FileAccess.Write, FileShare.None).Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub SystemAloneIsBackedUpAndTheFinishedPageShowsTheLogOpensTheFolderAndShutdownRuns()
+        ResetHome("Documents")
         Dim drive As String = MountDrive("/b7")
         Dim backupFolder As String = BackupTests.BackupFolder("/b7")
         RunBackup(drive, Sub(window)
-                             window.cbDocuments.Checked = True
                              window.cbSystem.Checked = True
                              window.cbShutdown.Checked = True
                          End Sub,
@@ -197,7 +241,7 @@ Public Class BackupTests
                       Assert.False(window.FastColoredTextBox1.Visible)
                       window.btnShowLog.PerformClick()
                       Assert.True(window.FastColoredTextBox1.Visible)
-                      Assert.Contains("reg export HKEY_CURRENT_USER exit code: 0", window.FastColoredTextBox1.Text)
+                      Assert.Contains("reg export HKEY_CURRENT_USER exit code: 0", TextOf(window.FastColoredTextBox1))
                       window.btnOpenBackupFolder.PerformClick()
                   End Sub)
         For Each export As String In {"HKEY_LOCAL_MACHINE.reg", "HKEY_CURRENT_USER.reg", "BCD"}

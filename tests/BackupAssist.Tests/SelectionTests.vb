@@ -47,10 +47,14 @@ Public Class SelectionTests
                                  If folder = saved Then window.btnSaveCustomPaths.PerformClick() Else window.btnAddCustom.PerformClick()
                              End Using
                              If folder = "second" Then
-                                 list.SelectedIndex = 0
+                                 ' The delete button shows only beside the selected item, and removes it.
+                                 Dim box As ListBox = Controls(Of ListBox)(list).Single()
+                                 Assert.DoesNotContain(Controls(Of Button)(list), Function(button) button.Visible)
+                                 box.SelectedIndex = 0
                                  Application.DoEvents()
-                                 Assert.True(Controls(Of Button)(list).Single(Function(button) button.Visible).Visible)
-                                 Controls(Of Button)(list).Single(Function(button) button.Visible).PerformClick()
+                                 Dim delete As Button = Controls(Of Button)(list).Single(Function(button) button.Visible)
+                                 Assert.InRange(delete.Top - box.Top, box.GetItemRectangle(0).Top, box.GetItemRectangle(0).Bottom)
+                                 delete.PerformClick()
                              End If
                          Next
                          Assert.Equal({Path.Combine(Home, "second")}, File.ReadAllLines(saved))
@@ -90,6 +94,7 @@ Public Class SelectionTests
     <Fact>
     Public Sub CheckForUpdatesStartsTheUpdaterAndTheLinksOpenTheSite()
         ResetHome("Documents")
+        Dim before As New HashSet(Of Integer)(Process.GetProcesses().Select(Function(running) running.Id))
         InMainWindow(Sub(window)
                          window.XtraTabControl1.SelectedTabPage = window.XtraTabPage_About
                          Application.DoEvents()
@@ -101,8 +106,19 @@ Public Class SelectionTests
         Try
             WaitFor(Function() Recorded().Split(ChrW(10)).Count(Function(line) line = site) = 2 And Recorded().Split(ChrW(10)).Contains("updater"), 20)
         Finally
-            Run("pkill", "-f updater.exe")
+            ' Only the updater that the click started is ended.
+            For Each started As Process In Process.GetProcesses().Where(Function(running) Not before.Contains(running.Id))
+                If CommandLineOf(started.Id).Contains("updater.exe") Then started.Kill()
+            Next
         End Try
     End Sub
+
+    Private Shared Function CommandLineOf(processId As Integer) As String
+        Try
+            Return File.ReadAllText($"/proc/{processId}/cmdline")
+        Catch ex As IOException
+            Return ""
+        End Try
+    End Function
 
 End Class

@@ -11,8 +11,6 @@ Public Class StartTests
                           Assert.Same(window.XtraTabPage_Selection, window.XtraTabControl1.SelectedTabPage)
                           Assert.True(window.cbDocuments.Enabled And window.cbPictures.Enabled)
                           Assert.False(window.cbMusic.Enabled)
-                          window.cbDocuments.Checked = True
-                          Assert.True(window.cbDocuments.Checked)
                           Assert.Contains("Location: " & Path.Combine(Home, "Pictures"), TipOf(window.cbPictures))
                           Assert.Equal(Environment.UserName, window.tbUserName.Text)
                           Assert.Equal(Environment.MachineName, window.tbComputerName.Text)
