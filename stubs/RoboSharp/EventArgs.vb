@@ -118,7 +118,7 @@ Namespace RoboSharp.EventArgObjects
         End Sub
     End Class
 
-    ''' <summary>A class despite its name: the counts of one command so far (copies, safe to keep).</summary>
+    ''' <summary>A class despite its name: the counts so far of one command, or summed over a queue's (copies, safe to keep).</summary>
     Public Class IProgressEstimatorUpdateEventArgs
         Inherits EventArgs
         Public ReadOnly Property FilesStatistic As Statistic
