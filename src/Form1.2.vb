@@ -86,9 +86,11 @@ Partial Public Class Form1 : Inherits XtraForm
 
         'Set the culture (specifically the datetime format) for this thread to dd/mm/yyyy
         System.Threading.Thread.CurrentThread.CurrentUICulture = New System.Globalization.CultureInfo("en-gb")
-        ' The default culture also applies to threads started later, which otherwise would not
+        System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-gb")
+        ' The default cultures also apply to threads started later, which otherwise would not
         ' inherit this thread's setting.
         System.Globalization.CultureInfo.DefaultThreadCurrentUICulture = New System.Globalization.CultureInfo("en-gb")
+        System.Globalization.CultureInfo.DefaultThreadCurrentCulture = New System.Globalization.CultureInfo("en-gb")
 
         'Lock the Form size down, we cannot have a variable form size with wizard style controls, all tabs need to be the same size
         Me.FormBorderStyle = Windows.Forms.FormBorderStyle.Fixed3D

@@ -23,6 +23,12 @@ Partial Public Class Form1
     ''' the next run.
     ''' </summary>
     Private Sub Queue_OnCompleted(sender As Object, e As RoboQueueCompletedEventArgs)
+        ' The queue raises this on a worker thread: it is handed to the grid's thread and ends there
+        ' before the awaited run does.
+        If GridControl_Progress.InvokeRequired Then
+            GridControl_Progress.Invoke(Sub() Queue_OnCompleted(sender, e))
+            Return
+        End If
         Update_TextField(lblCurrentJob, "-")
         ' CurrentJob decides whether this run is reported as an analysis or as a backup.
         If CurrentJob = JobType.ListOnly Then Update_TextField(lblCurrentOperation, "Analysis Finished")
@@ -243,6 +249,12 @@ Partial Public Class Form1
     ''' and 20%.
     ''' </summary>
     Private Sub Job_OnProgressEstimatorUpdated(sender As Object, e As IProgressEstimatorUpdateEventArgs)
+        ' The estimate is updated on worker threads, and the rows are bound to the grid, so they
+        ' change on the grid's thread.
+        If GridControl_Progress.InvokeRequired Then
+            GridControl_Progress.BeginInvoke(Sub() Job_OnProgressEstimatorUpdated(sender, e))
+            Return
+        End If
 
         ' First throws if progressData has no row of this type, so one row per DataType must exist
         ' before a job starts.

@@ -584,7 +584,7 @@ Public Class RoboCopySettings
             ' Only the date is kept. For example, 15 February 2024 at 14:30 is stored as
             ' "20240215" and reads back as midnight of that day. Assigning Nothing clears the
             ' filter.
-            MinLastAccessDate_String = If(Value.HasValue, Value.Value.ToString("yyyyMMdd"), Nothing)
+            MinLastAccessDate_String = If(Value.HasValue, Value.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture), Nothing)
         End Set
     End Property
 
@@ -611,7 +611,7 @@ Public Class RoboCopySettings
         Set
             ' The time of day is dropped here too. For example, 25 April 2022 at 09:00 is stored
             ' as "20220425".
-            MaxLastAccessDate_String = If(Value.HasValue, Value.Value.ToString("yyyyMMdd"), Nothing)
+            MaxLastAccessDate_String = If(Value.HasValue, Value.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture), Nothing)
         End Set
     End Property
 

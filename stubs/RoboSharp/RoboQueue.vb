@@ -8,9 +8,8 @@ Namespace RoboSharp
 
     ''' <summary>
     ''' Runs its commands on worker threads, MaxConcurrentJobs at a time (0 = all at once). Every event is
-    ''' raised on a worker thread except RunCompleted, which goes through the SynchronizationContext that
-    ''' was current when StartAll / StartAll_ListOnly was called (Send; directly when there was none) and
-    ''' finishes before the returned Task completes. After StopAll, commands not yet started are skipped:
+    ''' raised on a worker thread, RunCompleted too, which finishes before the Task that StartAll /
+    ''' StartAll_ListOnly returned completes. After StopAll, commands not yet started are skipped:
     ''' they are not run and add no results; the run's Status.AnyWasCancelled is True.
     ''' </summary>
     Public Class RoboQueue
@@ -102,11 +101,10 @@ Namespace RoboSharp
                 cmds = _commands.ToArray()
                 If listOnly Then _listResults = results Else _runResults = results
             End SyncLock
-            Dim ctx As SynchronizationContext = SynchronizationContext.Current
-            Return Task.Run(Sub() RunQueue(cmds, listOnly, results, ctx))
+            Return Task.Run(Sub() RunQueue(cmds, listOnly, results))
         End Function
 
-        Private Sub RunQueue(cmds As RoboCommand(), listOnly As Boolean, results As RoboQueueResults, ctx As SynchronizationContext)
+        Private Sub RunQueue(cmds As RoboCommand(), listOnly As Boolean, results As RoboQueueResults)
             Try
                 _estimator = New QueueProgressEstimator()
                 RaiseEvent OnProgressEstimatorCreated(Me, New ProgressEstimatorCreatedEventArgs(_estimator))
@@ -140,12 +138,7 @@ Namespace RoboSharp
                     results.Cancelled = _stopRequested
                     Interlocked.Exchange(_running, 0)
                 End SyncLock
-                Dim args As New RoboQueueCompletedEventArgs(results.StartTime, results.EndTime, results)
-                If ctx IsNot Nothing Then
-                    ctx.Send(Sub(state) RaiseRunCompleted(args), Nothing)
-                Else
-                    RaiseRunCompleted(args)
-                End If
+                RaiseEvent RunCompleted(Me, New RoboQueueCompletedEventArgs(results.StartTime, results.EndTime, results))
             End Try
         End Sub
 
@@ -158,10 +151,6 @@ Namespace RoboSharp
             Else
                 RaiseEvent RunResultsUpdated(Me, New ResultListUpdatedEventArgs())
             End If
-        End Sub
-
-        Private Sub RaiseRunCompleted(args As RoboQueueCompletedEventArgs)
-            RaiseEvent RunCompleted(Me, args)
         End Sub
 
         ''' <summary>Hands out the sums of the commands' latest counts to ValuesUpdated handlers.</summary>

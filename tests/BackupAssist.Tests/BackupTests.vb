@@ -53,13 +53,19 @@ Public Class BackupTests
         Dim drive As String = MountDrive("/b1")
         Dim messages As New List(Of String)
         Dim lefts As New List(Of Long)
+        Dim changedOffTheWindowsThread As Boolean
         RunBackup(drive, Sub(window)
                              window.cbDocuments.Checked = True
                              Member(Of ListBoxControl)(window, "ListBoxControl_CustomSources").Items.Add(custom)
                              window.cbShowAnalysisSummary.Checked = True
-                             ' Every value that the progress monitor's Files row shows as left to copy.
+                             ' Every value that the progress monitor's Files row shows as left to copy, and
+                             ' whether the row, which the grid shows, changed on a thread other than the window's.
                              Dim files As ProgressData = Member(Of IEnumerable(Of ProgressData))(window, "progressData").First(Function(row) row.Type = ProgressData.DataType.Files)
-                             AddHandler CType(files, ComponentModel.INotifyPropertyChanged).PropertyChanged, Sub(sender, e) If e.PropertyName = "Copied" Then lefts.Add(files.Copied)
+                             AddHandler CType(files, ComponentModel.INotifyPropertyChanged).PropertyChanged,
+                                 Sub(sender, e)
+                                     If window.InvokeRequired Then changedOffTheWindowsThread = True
+                                     If e.PropertyName = "Copied" Then lefts.Add(files.Copied)
+                                 End Sub
                          End Sub,
                   Sub(window, finished)
                       Assert.Equal("Backup Completed", finished)
@@ -68,6 +74,7 @@ Public Class BackupTests
                       Assert.Contains("#EndJob: Documents", TextOf(window.FastColoredTextBox1))
                       ' From the analysis's 4, the Files row counts down once over both jobs.
                       Assert.Equal({4L, 3L, 2L, 1L, 0L}, lefts.Skip(lefts.IndexOf(4)))
+                      Assert.False(changedOffTheWindowsThread)
                   End Sub, messages)
         For Each copy As String In {"Documents/a.txt", "Documents/one/b.txt", "Documents/one/two/c.txt", "Custom Source (1)/d.txt"}
             Assert.True(File.Exists(Path.Combine(BackupFolder("/b1"), copy)), copy)
