@@ -286,8 +286,7 @@ Partial Public Class Form1 : Inherits XtraForm
         GridControl_Progress.DataSource = progressData
 
         '// Determine if the app is running inside a desktop bridge packaged app (UWP/Appx/Msix)
-        Dim helper As New Helpers
-        Dim isPackaged = helper.IsRunningAsUwp()
+        Dim isPackaged = New Helpers().IsRunningAsUwp()
 
         'Base App runs Updater App to enable autoupdate functionality
         If isPackaged Then
@@ -301,8 +300,7 @@ Partial Public Class Form1 : Inherits XtraForm
         updaterModulePath = System.IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "updater.exe")
         If Not isPackaged Then
             Try
-                Dim updaterProcess As Process = System.Diagnostics.Process.Start(updaterModulePath, "/silent")
-                updaterProcess.Close()
+                System.Diagnostics.Process.Start(updaterModulePath, "/silent").Close()
             Catch ex As Exception
             End Try
         End If
@@ -450,18 +448,11 @@ Partial Public Class Form1 : Inherits XtraForm
 
         If My.Computer.FileSystem.DirectoryExists(outlookAppDataPath) Then
 
-            Dim dirString = outlookAppDataPath
-            Dim files As String() = Nothing
-            Dim filt = ".pst"
-
             'Check for PST Files in default location
-            files = Directory.GetFiles(dirString)
-
-            Dim Str As String = Nothing
             ' The loop does not stop at the first match. Extra matches repeat the same
             ' assignments, so the result is the same as for one match.
-            For Each Str In files
-                If Str.Contains(filt) = True Then
+            For Each file As String In Directory.GetFiles(outlookAppDataPath)
+                If file.Contains(".pst") Then
                     OutlookPSTFilesInAppdata = True
                     cbOutlook.Enabled = True
                     cbOutlook.CheckState = CheckState.Unchecked
@@ -476,16 +467,9 @@ Partial Public Class Form1 : Inherits XtraForm
         'Check for OST File
         If My.Computer.FileSystem.DirectoryExists(outlookAppDataPath) Then
 
-            Dim dirString = outlookAppDataPath
-            Dim files As String() = Nothing
-            Dim filt = ".ost"
-
             'Check for OST Files
-            files = Directory.GetFiles(dirString)
-
-            Dim Str As String = Nothing
-            For Each Str In files
-                If Str.Contains(filt) = True Then
+            For Each file As String In Directory.GetFiles(outlookAppDataPath)
+                If file.Contains(".ost") Then
                     OutlookOSTFilesInAppdata = True
                     cbOutlook.Enabled = True
                     ' Clears the checkbox value so an OST-only setup is not offered as a
@@ -503,16 +487,9 @@ Partial Public Class Form1 : Inherits XtraForm
         Dim documentsOutlookPath As String = System.IO.Path.Combine(paths.DocumentsPath, "Outlook Files")
         If My.Computer.FileSystem.DirectoryExists(documentsOutlookPath) Then
 
-            Dim dirString = documentsOutlookPath
-            Dim files As String() = Nothing
-            Dim filt = ".pst"
-
             'Check for PST Files
-            files = Directory.GetFiles(dirString)
-
-            Dim Str As String = Nothing
-            For Each Str In files
-                If Str.Contains(filt) = True Then
+            For Each file As String In Directory.GetFiles(documentsOutlookPath)
+                If file.Contains(".pst") Then
                     OutlookFilesInDocuments = True
                     cbOutlook.Enabled = True
                     cbOutlook.CheckState = CheckState.Unchecked
@@ -569,15 +546,14 @@ Partial Public Class Form1 : Inherits XtraForm
 
         'Populate the DriveSelect ComboBox with the Drives attached to the system whereby,
         'they can not be C:\ for the system drive nor CD/DVD ROM Drives
-        Dim dvc As IO.DriveInfo() = IO.DriveInfo.GetDrives()
-        For Each dvci As IO.DriveInfo In dvc
+        For Each drive As IO.DriveInfo In IO.DriveInfo.GetDrives()
             ' IsReady must be true before VolumeLabel is read on the next line, because an unready
             ' drive has no readable label. Only the exact name "C:\" is excluded. Removable, fixed
             ' and network drives all remain eligible.
-            If dvci.IsReady And dvci.Name <> "C:\" And dvci.DriveType <> IO.DriveType.CDRom Then
+            If drive.IsReady And drive.Name <> "C:\" And drive.DriveType <> IO.DriveType.CDRom Then
                 ' Items read like "E:\ - Backup". The drive root comes first, followed by the
                 ' label, which may be empty.
-                cbDestination.Properties.Items.Add(dvci.Name & " - " & dvci.VolumeLabel)
+                cbDestination.Properties.Items.Add(drive.Name & " - " & drive.VolumeLabel)
             End If
         Next
     End Sub
