@@ -69,8 +69,8 @@ Partial Public Class Form1
         ' TimeSpan.Hours only runs from 0 to 23, so whole days are folded into the hour count. For
         ' example, 1 day 3 h is logged as 27 h.
         If e.TimeSpan.Days <> 0 Then
-            Dim H As Integer = CInt(e.TimeSpan.Days) * 24 + CInt(e.TimeSpan.Hours)
-            Serilog_logger.Information("Queue Duration: " & H & " h " & e.TimeSpan.Minutes & " m " & e.TimeSpan.Seconds & " s " & e.TimeSpan.Milliseconds & " ms")
+            Dim hours As Integer = e.TimeSpan.Days * 24 + e.TimeSpan.Hours
+            Serilog_logger.Information("Queue Duration: " & hours & " h " & e.TimeSpan.Minutes & " m " & e.TimeSpan.Seconds & " s " & e.TimeSpan.Milliseconds & " ms")
         Else
             Serilog_logger.Information("Queue Duration: " & e.TimeSpan.Hours & " h " & e.TimeSpan.Minutes & " m " & e.TimeSpan.Seconds & " s " & e.TimeSpan.Milliseconds & " ms")
         End If
@@ -201,8 +201,8 @@ Partial Public Class Form1
             ' Days are folded into hours the same way as in the queue summary, so 2 days 5 h is
             ' logged as 53 h.
             If e.TimeSpan.Days <> 0 Then
-                Dim H As Integer = CInt(e.TimeSpan.Days) * 24 + CInt(e.TimeSpan.Hours)
-                Serilog_logger.Information("Job Duration: " & H & " h " & e.TimeSpan.Minutes & " m " & e.TimeSpan.Seconds & " s " & e.TimeSpan.Milliseconds & " ms")
+                Dim hours As Integer = e.TimeSpan.Days * 24 + e.TimeSpan.Hours
+                Serilog_logger.Information("Job Duration: " & hours & " h " & e.TimeSpan.Minutes & " m " & e.TimeSpan.Seconds & " s " & e.TimeSpan.Milliseconds & " ms")
             Else
                 Serilog_logger.Information("Job Duration: " & e.TimeSpan.Hours & " h " & e.TimeSpan.Minutes & " m " & e.TimeSpan.Seconds & " s " & e.TimeSpan.Milliseconds & " ms")
             End If
@@ -248,11 +248,11 @@ Partial Public Class Form1
     ''' estimator has counted so far. For example, 200 analysed files with 40 copied shows 160 left
     ''' and 20%.
     ''' </summary>
-    Private Sub Job_OnProgressEstimatorUpdated(sender As Object, e As IProgressEstimatorUpdateEventArgs)
+    Private Sub RoboQueue_OnProgressEstimatorUpdated(sender As Object, e As IProgressEstimatorUpdateEventArgs)
         ' The estimate is updated on worker threads, and the rows are bound to the grid, so they
         ' change on the grid's thread.
         If GridControl_Progress.InvokeRequired Then
-            GridControl_Progress.BeginInvoke(Sub() Job_OnProgressEstimatorUpdated(sender, e))
+            GridControl_Progress.BeginInvoke(Sub() RoboQueue_OnProgressEstimatorUpdated(sender, e))
             Return
         End If
 
@@ -273,7 +273,7 @@ Partial Public Class Form1
             If AnalysisResultsFiles_Copied = 0 Then
                 itemFile.Percent = 100
             Else
-                itemFile.Percent = (CDbl(e.FilesStatistic.Copied) / CDbl(AnalysisResultsFiles_Copied)) * 100
+                itemFile.Percent = (e.FilesStatistic.Copied / AnalysisResultsFiles_Copied) * 100
             End If
         Else
             If AnalysisResultsFiles_Copied = 0 And AnalysisResultsFiles_Extras = 0 Then
@@ -281,7 +281,7 @@ Partial Public Class Form1
             Else
                 ' When mirroring, extras are added to both sides. For example, 30 copied plus 10
                 ' extras out of 150 plus 50 gives 20%.
-                itemFile.Percent = (CDbl(e.FilesStatistic.Copied + e.FilesStatistic.Extras) / CDbl(AnalysisResultsFiles_Copied + AnalysisResultsFiles_Extras)) * 100
+                itemFile.Percent = ((e.FilesStatistic.Copied + e.FilesStatistic.Extras) / (AnalysisResultsFiles_Copied + AnalysisResultsFiles_Extras)) * 100
             End If
         End If
 
@@ -296,13 +296,13 @@ Partial Public Class Form1
             If AnalysisResultsDirectories_Copied = 0 Then
                 itemDirs.Percent = 100
             Else
-                itemDirs.Percent = (CDbl(e.DirectoriesStatistic.Copied) / CDbl(AnalysisResultsDirectories_Copied)) * 100
+                itemDirs.Percent = (e.DirectoriesStatistic.Copied / AnalysisResultsDirectories_Copied) * 100
             End If
         Else
             If AnalysisResultsDirectories_Copied = 0 And AnalysisResultsDirectories_Extras = 0 Then
                 itemDirs.Percent = 100
             Else
-                itemDirs.Percent = (CDbl(e.DirectoriesStatistic.Copied + e.DirectoriesStatistic.Extras) / CDbl(AnalysisResultsDirectories_Copied + AnalysisResultsDirectories_Extras)) * 100
+                itemDirs.Percent = ((e.DirectoriesStatistic.Copied + e.DirectoriesStatistic.Extras) / (AnalysisResultsDirectories_Copied + AnalysisResultsDirectories_Extras)) * 100
             End If
         End If
 
@@ -317,13 +317,13 @@ Partial Public Class Form1
             If AnalysisResultsBytes_Copied = 0 Then
                 itemBytes.Percent = 100
             Else
-                itemBytes.Percent = (CDbl(e.BytesStatistic.Copied) / CDbl(AnalysisResultsBytes_Copied)) * 100
+                itemBytes.Percent = (e.BytesStatistic.Copied / AnalysisResultsBytes_Copied) * 100
             End If
         Else
             If AnalysisResultsBytes_Copied = 0 And AnalysisResultsBytes_Extras = 0 Then
                 itemBytes.Percent = 100
             Else
-                itemBytes.Percent = (CDbl(e.BytesStatistic.Copied + e.BytesStatistic.Extras) / CDbl(AnalysisResultsBytes_Copied + AnalysisResultsBytes_Extras)) * 100
+                itemBytes.Percent = ((e.BytesStatistic.Copied + e.BytesStatistic.Extras) / (AnalysisResultsBytes_Copied + AnalysisResultsBytes_Extras)) * 100
             End If
         End If
 
@@ -333,7 +333,7 @@ Partial Public Class Form1
     ''' The queue's estimate counts down what the analysis found, so it is only followed while copying.
     ''' </summary>
     Private Sub RoboQueue_OnProgressEstimatorCreated(sender As Object, e As ProgressEstimatorCreatedEventArgs)
-        If CurrentJob = JobType.Copy Then AddHandler e.ResultsEstimate.ValuesUpdated, AddressOf Job_OnProgressEstimatorUpdated
+        If CurrentJob = JobType.Copy Then AddHandler e.ResultsEstimate.ValuesUpdated, AddressOf RoboQueue_OnProgressEstimatorUpdated
     End Sub
 
     Private Sub RoboQueue_OnCommandStarted(sender As Object, e As RoboQueueCommandStartedEventArgs)
