@@ -149,12 +149,12 @@ Partial Public Class Form1
         End If
 
         If ListBoxControl_CustomSources.ItemCount > 0 Then
-            Dim tempcounter As Integer = 1
+            Dim customSourceNumber As Integer = 1
             For Each item As Object In ListBoxControl_CustomSources.Items
                 ' Custom sources are numbered from 1 in list order, so each job gets a distinct
                 ' name.
-                AddJobCustom($"Custom Source ({tempcounter})", item.ToString, destinationpath)
-                tempcounter += 1
+                AddJobCustom($"Custom Source ({customSourceNumber})", item.ToString, destinationpath)
+                customSourceNumber += 1
             Next
         End If
 
